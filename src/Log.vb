@@ -28,6 +28,7 @@ Public Class Log
         LogEventCol.DataType = System.Type.[GetType]("System.String")
         LogTable.Columns.Add(LogEventCol)
         DG.DataSource = LogTable
+        DG.DefaultCellStyle.Padding = New Padding(0, -3, 0, -3) 'Mono draws no text taller than its cell; .NET takes a negative padding as 0
         UpdateLog()
         DrawDataGrid()
         ' Set last so the SizeChanged handler runs with LogSize already counted by UpdateLog.

@@ -157,6 +157,7 @@ Partial Public Class Main
             End While
         End Using 'Not disposing this will cause file in use on delete during setup
         DG.RowTemplate.Height = 15 'set tight, need to set before setting datasource!
+        DG.DefaultCellStyle.Padding = New Padding(0, -3, 0, -3) 'Mono draws no text taller than its cell; .NET takes a negative padding as 0
         DG.DataSource = PingTable 'needs to be in for test
         DrawDataGrid()
 

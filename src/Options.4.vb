@@ -20,6 +20,7 @@ Partial Public Class Options
         ' but if Main.EmailTable is later replaced by a new table, this grid keeps showing the old
         ' one.
         Me.DGEmail.DataSource = Main.EmailTable  ' sets the datagrid email to the datatable items
+        Me.DGEmail.DefaultCellStyle.Padding = New Padding(0, -3, 0, -3) 'Mono draws no text taller than its cell; .NET takes a negative padding as 0
 
     End Sub
 
