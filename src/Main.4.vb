@@ -466,6 +466,16 @@ Partial Public Class Main
     End Sub
 
 
+    Private Sub menuItemShow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuItemShow.Click
+        ' Main_Resize then hides the tray icon and puts the window back in the taskbar.
+        Me.WindowState = FormWindowState.Normal
+    End Sub
+
+    Private Sub menuItemExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuItemExit.Click
+        ' Closing the main form ends the program.
+        Me.Close()
+    End Sub
+
     Private Sub Main_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
 
         ' Layout and graph drawing wait for initDone, since ScaleWindow reads PingTable and the

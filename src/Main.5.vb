@@ -34,7 +34,8 @@ Partial Public Class Main
 
             DomDoc.Save(machinesXMLPath)
             ' The timer stays stopped while the alert table, ping table and arrays are changed,
-            ' and is restarted only after the grid is redrawn.
+            ' and is left as it was found once the grid is redrawn, so a licence stop holds.
+            Dim TimerRunning As Boolean = PingTimer.Enabled
             PingTimer.Stop()
 
             ' Walks backwards so RemoveAt does not shift rows that are still to be checked. Alert
@@ -49,16 +50,16 @@ Partial Public Class Main
             PingTable.Rows.RemoveAt(RemoveReturn)
 
             ' Shift the machine arrays down over the removed entry
-            For Counter = RemoveReturn - 1 To UBound(MachineListAddress) - 1
+            For Counter = RemoveReturn To UBound(MachineListAddress) - 1
                 MachineListAddress(Counter) = MachineListAddress(Counter + 1)
             Next
 
-            For Counter = RemoveReturn - 1 To UBound(MachineListRoundTrip) - 1
+            For Counter = RemoveReturn To UBound(MachineListRoundTrip) - 1
                 MachineListRoundTrip(Counter) = MachineListRoundTrip(Counter + 1)
             Next
 
             DrawDataGrid()
-            PingTimer.Start()
+            PingTimer.Enabled = TimerRunning
         Else
             MessageBox.Show("Heartbeats cannot be removed. Please make another selection.")
         End If

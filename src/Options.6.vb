@@ -438,10 +438,13 @@ Partial Public Class Options
         ImportSettingsDialog.Filter = "XML Documents (*.xml)|*.xml"
         If ImportSettingsDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Pinging stops before the imported file is brought in through UpgradeXML. The table
-            ' and this form are then reloaded from the result.
+            ' and this form are then reloaded from the result, and the timer is left as it was
+            ' found, so a licence stop holds.
+            Dim TimerRunning As Boolean = Main.PingTimer.Enabled
             Main.PingTimer.Stop()
             Main.UpgradeXML(ImportSettingsDialog.FileName)
             Main.initTable()
+            Main.PingTimer.Enabled = TimerRunning
             GetOptions()
         End If
 

@@ -309,6 +309,18 @@ Partial Public Class Options
         EmailTo.Text = ""
         EmailName.Focus()
     End Sub
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        ' Sends a test message through the account shown in the form. SendMail reports a failure.
+        If DGEmail.CurrentRow.Index > 0 Then
+            Main.SetMailInfo(EmailName.Text)
+            Main.SendMailInfo(6) = "SymeVia Monitor Test Email"
+            Main.SendMailInfo(7) = "This is a test message from SymeVia Monitor on " & Environment.MachineName & "."
+            Main.SendMail()
+        Else
+            MessageBox.Show("Please make a selection first.")
+        End If
+    End Sub
+
     Private Sub ButtonRemoveEmailAccount_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemoveEmailAccount.Click
         ' Row 0 is not an account and cannot be removed.
         If DGEmail.CurrentRow.Index = 0 Then Exit Sub
@@ -440,7 +452,7 @@ Partial Public Class Options
 
     End Sub
 
-    Private Sub ComboDefaultGraph_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboDefaultGraph_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboDefaultGraph.SelectedIndexChanged
         If ComboDefaultGraph.Focused = True Then
             OptionChange()
         End If
