@@ -216,6 +216,15 @@ Friend Module Program
         Return WaitFor(Function() File.Exists(SmtpLog) AndAlso File.ReadAllText(SmtpLog).Contains(Text), 10000)
     End Function
 
+    ''' <summary>Text as machines.xml stores its templates and FTP log-in.</summary>
+    Public Function Stored(ByVal Text As String) As String
+        Return Convert.ToBase64String(Text.Select(Function(Letter) CByte(AscW(Letter))).ToArray())
+    End Function
+
+    Public Function BackColor(ByVal Name As String) As Integer
+        Return Forms.Main.DG.Rows(RowIndex(Name)).DefaultCellStyle.BackColor.ToArgb()
+    End Function
+
     Public Function Setting(ByVal Name As String) As String
         Dim Settings As New XmlDocument
         Settings.Load(Forms.Main.machinesXMLPath)
