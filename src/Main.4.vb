@@ -467,8 +467,11 @@ Partial Public Class Main
 
 
     Private Sub menuItemShow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuItemShow.Click
-        ' Main_Resize then hides the tray icon and puts the window back in the taskbar.
+        ' Main_Resize then hides the tray icon and puts the window back in the taskbar. Where the
+        ' window is Normal already (Mono shows it again once it leaves the taskbar), no Resize
+        ' follows, so Main_Resize is run here.
         Me.WindowState = FormWindowState.Normal
+        If Not Me.ShowInTaskbar Then Main_Resize(Me, EventArgs.Empty)
     End Sub
 
     Private Sub menuItemExit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuItemExit.Click

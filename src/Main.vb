@@ -368,6 +368,9 @@ Partial Public Class Main
 
     Private Sub Main_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
 
+        ' Mono raises Load again each time it recreates the window, as a ShowInTaskbar change
+        ' does; the program loads once.
+        If initDone Then Exit Sub
         ' UpgradeXML runs on the machines file before init, and CheckUpdate comes after
         ' CheckLicense, so its worker thread starts only once the other load steps have returned.
         UpgradeXML(machinesXMLPath)

@@ -1,0 +1,62 @@
+Imports System.Reflection
+
+''' <summary>The tray menu, Send Test Email and the default graph.</summary>
+Public Class JoinTests
+
+    Private Shared Function Member(ByVal Window As Global.SymeVia.Main, ByVal Name As String) As Object
+        Return GetType(Global.SymeVia.Main).GetProperty(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Window)
+    End Function
+
+    <Fact>
+    Public Sub TheTrayMenuShowsTheMinimizedWindowAgainAndExits()
+        OnUI(Sub()
+                 StartProgram(Sub(Settings) SetSetting(Settings, "minimizetotray", "true"))
+                 Dim Window As Global.SymeVia.Main = Forms.Main
+                 Window.WindowState = FormWindowState.Minimized
+                 Assert.True(WaitFor(Function() Not Window.ShowInTaskbar))
+                 Assert.True(Member(Window, "trayIcon").Visible)
+                 Member(Window, "menuItemShow").PerformClick()
+                 Assert.True(WaitFor(Function() Window.ShowInTaskbar))
+                 Assert.Equal(FormWindowState.Normal, Window.WindowState)
+                 Assert.False(Member(Window, "trayIcon").Visible)
+                 Member(Window, "menuItemExit").PerformClick()
+                 Assert.True(Window.IsDisposed)
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SendTestEmailSendsThroughTheSelectedAccount()
+        OnUI(Sub()
+                 StartProgram(Sub(Settings) AddXml(Settings, AccountXml("Local SMTP")))
+                 Answer("Options", Sub(Window)
+                                       Dim Dialog As Global.SymeVia.Options = Window
+                                       Dialog.HTMLExportSettings.SelectedTab = Dialog.EmailServers
+                                       Dialog.Button1.PerformClick()
+                                       Dialog.DGEmail.CurrentCell = Dialog.DGEmail(0, 1)
+                                       GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Dialog.DGEmail, {EventArgs.Empty})
+                                       Dialog.Button1.PerformClick()
+                                       Dialog.Close()
+                                   End Sub)
+                 Forms.Main.BtnSize.PerformClick()
+                 Assert.Equal("Please make a selection first.", Shown(3))
+                 Assert.True(MailReceived("Subject: SymeVia Monitor Test Email"))
+             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ADefaultGraphChosenAloneIsSaved()
+        OnUI(Sub()
+                 StartProgram()
+                 Answer("Options", Sub(Window)
+                                       Dim Dialog As Global.SymeVia.Options = Window
+                                       Dialog.HTMLExportSettings.SelectedTab = Dialog.TabGraphOptions
+                                       Dialog.ComboDefaultGraph.Focus()
+                                       Dialog.ComboDefaultGraph.SelectedIndex = 1
+                                       Dialog.Close()
+                                   End Sub)
+                 Forms.Main.BtnSize.PerformClick()
+                 Assert.Equal("Secondary Heartbeat", Setting("defaultgraph"))
+             End Sub)
+    End Sub
+
+End Class
