@@ -32,8 +32,7 @@ Public Class JoinTests
                                        Dim Dialog As Global.SymeVia.Options = Window
                                        Dialog.HTMLExportSettings.SelectedTab = Dialog.EmailServers
                                        Dialog.Button1.PerformClick()
-                                       Dialog.DGEmail.CurrentCell = Dialog.DGEmail(0, 1)
-                                       GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Dialog.DGEmail, {EventArgs.Empty})
+                                       RowClicked(Dialog.DGEmail, 1)
                                        Dialog.Button1.PerformClick()
                                        Dialog.Close()
                                    End Sub)

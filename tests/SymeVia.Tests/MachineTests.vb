@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 ''' <summary>The Add/Edit machine dialog and Remove.</summary>
 Public Class MachineTests
 
@@ -56,8 +54,7 @@ Public Class MachineTests
                                             Dim Dialog As Global.SymeVia.Add = Window
                                             Assert.Equal({"Old Name", "127.0.0.1"}, {Dialog.TextName.Text, Dialog.TextAddress.Text})
                                             Dialog.TextName.Text = "New Name"
-                                            Dialog.DGAlerts.CurrentCell = Dialog.DGAlerts(0, 0)
-                                            GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Dialog.DGAlerts, {New DataGridViewCellEventArgs(0, 0)})
+                                            RowClicked(Dialog.DGAlerts, 0)
                                             Assert.Equal("90", Dialog.TextResetThreshold.Text)
                                             Dialog.TextThreshold.Text = "250"
                                             Dialog.ButtonAlertChange.PerformClick()

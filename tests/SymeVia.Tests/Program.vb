@@ -216,6 +216,36 @@ Friend Module Program
         Return WaitFor(Function() File.Exists(SmtpLog) AndAlso File.ReadAllText(SmtpLog).Contains(Text), 10000)
     End Function
 
+    ''' <summary>Text typed into a box: it has the focus, as the program's handlers ask.</summary>
+    Public Sub Typed(ByVal Box As Control, ByVal Text As String)
+        Box.Focus()
+        Box.Text = Text
+    End Sub
+
+    ''' <summary>A check box clicked: it takes the focus and changes.</summary>
+    Public Sub Clicked(ByVal Box As CheckBox)
+        Box.Focus()
+        Box.Checked = Not Box.Checked
+    End Sub
+
+    ''' <summary>Opens Options from the main window on a tab, lets Use work in it, and closes it.</summary>
+    Public Sub InOptions(ByVal Tab As Func(Of Global.SymeVia.Options, TabPage), ByVal Use As Action(Of Global.SymeVia.Options))
+        Answer("Options", Sub(Window)
+                              Dim Dialog As Global.SymeVia.Options = Window
+                              Dialog.HTMLExportSettings.SelectedTab = Tab(Dialog)
+                              Use(Dialog)
+                              Dialog.Close()
+                          End Sub)
+        Forms.Main.BtnSize.PerformClick()
+    End Sub
+
+    ''' <summary>A grid row clicked, as DataGridView raises it.</summary>
+    Public Sub RowClicked(ByVal Grid As DataGridView, ByVal Index As Integer)
+        Grid.CurrentCell = Grid(0, Index)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Grid, {EventArgs.Empty})
+        GetType(DataGridView).GetMethod("OnCellClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Grid, {New DataGridViewCellEventArgs(0, Index)})
+    End Sub
+
     ''' <summary>Text as machines.xml stores its templates and FTP log-in.</summary>
     Public Function Stored(ByVal Text As String) As String
         Return Convert.ToBase64String(Text.Select(Function(Letter) CByte(AscW(Letter))).ToArray())
