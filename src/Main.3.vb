@@ -159,6 +159,8 @@ Partial Public Class Main
         DG.RowTemplate.Height = 15 'set tight, need to set before setting datasource!
         DG.DefaultCellStyle.Padding = New Padding(0, -3, 0, -3) 'Mono draws no text taller than its cell; .NET takes a negative padding as 0
         DG.DataSource = PingTable 'needs to be in for test
+        ' Mono leaves the grid with no current row once the table is refilled; .NET moves to row 0.
+        If DG.CurrentRow Is Nothing Then DG.CurrentCell = DG(0, 0)
         DrawDataGrid()
 
         ' Window chrome height, e.g. Height 300 and ClientSize.Height 261 give 39. The form then

@@ -12,6 +12,13 @@ Partial Public Class Main
 #Region "Read/Parse/Write XML"
     Public Sub UpgradeXML(ByVal inputXMLFileName As String)
 
+        ' An imported file replaces the settings file first, so that the steps below, which read
+        ' and write machinesXMLPath as well as the file named here, all work on the one file.
+        If inputXMLFileName <> machinesXMLPath Then
+            IO.File.Copy(inputXMLFileName, machinesXMLPath, True)
+            inputXMLFileName = machinesXMLPath
+        End If
+
         Dim tmpXML As XmlDocument = New XmlDocument()
         ' With no resolver, the loader does not fetch external DTDs or entities that the file
         ' references.

@@ -50,6 +50,8 @@ Friend Module Program
         Environment.CurrentDirectory = Folder
         Dim Ready As New ManualResetEvent(False)
         Dim UIThread As New Thread(Sub()
+                                       ' An exception the program leaves unhandled fails the test, in place of Mono's dialog.
+                                       AddHandler Application.ThreadException, Sub(Source, Failure) If HandlerFailure Is Nothing Then HandlerFailure = ExceptionDispatchInfo.Capture(Failure.Exception)
                                        Pump = New Control()
                                        Dim Handle As IntPtr = Pump.Handle
                                        Dim Answerer As New Windows.Forms.Timer With {.Interval = 50}
