@@ -186,7 +186,6 @@ Partial Class Add
         Me.DGAlerts.AllowUserToAddRows = False
         Me.DGAlerts.AllowUserToDeleteRows = False
         Me.DGAlerts.AllowUserToResizeRows = False
-        Me.DGAlerts.AutoSizeColumnsMode = System.Windows.Forms.DataGridViewAutoSizeColumnsMode.Fill
         Me.DGAlerts.BackgroundColor = System.Drawing.Color.DimGray
         Me.DGAlerts.BorderStyle = System.Windows.Forms.BorderStyle.None
         DataGridViewCellStyle1.BackColor = System.Drawing.Color.Black
@@ -331,7 +330,6 @@ Partial Class Add
         Me.ForeColor = System.Drawing.Color.White
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Name = "Add"
-        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
         Me.Text = "Add Machine"
         CType(Me.DGAlerts, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)

@@ -89,15 +89,20 @@ Public Class TickTests
              End Sub)
     End Sub
 
+    ''' <summary>The web monitor on, with its graph, exporting at every tick.</summary>
+    Private Shared Sub WebMonitorOn(ByVal Settings As XmlDocument)
+        SetSetting(Settings, "webmonitor", "true")
+        SetSetting(Settings, "webmonitorinterval", "0")
+        SetSetting(Settings, "webmonitorgraph", "true")
+    End Sub
+
     <Fact>
     Public Sub TheWebStatusPageAndGraphAreWrittenToAFolder()
         Dim Web As String = Path.Combine(Path.GetTempPath(), "symevia-web-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Web)
         OnUI(Sub()
                  StartProgram(Sub(Settings)
-                                  SetSetting(Settings, "webmonitor", "true")
-                                  SetSetting(Settings, "webmonitorinterval", "0")
-                                  SetSetting(Settings, "webmonitorgraph", "true")
+                                  WebMonitorOn(Settings)
                                   SetSetting(Settings, "webmonitorfilepath", Path.Combine(Web, "status.htm"))
                               End Sub)
                  Tick()
@@ -116,9 +121,7 @@ Public Class TickTests
         Directory.CreateDirectory(Web)
         OnUI(Sub()
                  StartProgram(Sub(Settings)
-                                  SetSetting(Settings, "webmonitor", "true")
-                                  SetSetting(Settings, "webmonitorinterval", "0")
-                                  SetSetting(Settings, "webmonitorgraph", "true")
+                                  WebMonitorOn(Settings)
                                   SetSetting(Settings, "webmonitoruploadmethod", "ftp")
                                   SetSetting(Settings, "webmonitorftpserver", "127.0.0.1")
                                   SetSetting(Settings, "webmonitorftpport", "2121")
