@@ -179,7 +179,8 @@ Partial Public Class Options
         DGEmail.Rows(0).DefaultCellStyle.ForeColor = Main.GetColor("header")
         'Make all of the columns invisible from the 4th column on
         For x = 3 To DGEmail.Columns.Count - 1
-            DGEmail.Columns(x).Visible = False
+            ' Set only when it changes: Mono repaints on every set, and this runs in Paint.
+            If DGEmail.Columns(x).Visible Then DGEmail.Columns(x).Visible = False
         Next
         Dim count As Integer
         For count = 0 To DGEmail.RowCount - 1
