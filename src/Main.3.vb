@@ -35,6 +35,8 @@ Partial Public Class Main
         EmailTable.Rows.Add(EmailTableRow)
         'Header row
         AlertTable.Clear()
+        ' The colours are read afresh too, or a reload (an import) would list each one twice.
+        ColorTable.Clear()
         AlertTableRow = AlertTable.NewRow
         AlertTableRow("Name") = "Alert Description"
         AlertTableRow("Type") = "Type"

@@ -86,6 +86,7 @@ Public Class SettingsTests
                  AssertUpgraded()
                  Assert.Equal({"Name", "Primary Heartbeat", "Secondary Heartbeat", "Imported"}, Forms.Main.PingTable.Rows.Cast(Of DataRow).Select(Function(Machine) Machine("Name")))
                  Assert.False(Forms.Main.PingTimer.Enabled)
+                 Assert.Equal(Forms.Main.ColorTable.Rows.Count, Forms.Main.ColorTable.DefaultView.ToTable(True, "Name").Rows.Count)
              End Sub)
     End Sub
 
