@@ -42,7 +42,6 @@ Public Class Add
         End If
 
         DGAlerts.DataSource = AlertList
-        DGAlerts.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
     End Sub
 
     Private Sub DGAlerts_CellClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DGAlerts.CellClick
