@@ -6,12 +6,14 @@ Public Class Add
     ' The machine's alerts while the dialog is open. They reach machines.xml and Main's alert
     ' table only when the machine is saved.
     Dim AlertList As New DataTable("AlertList")
+    ' The alert columns the dialog edits, named as in Main's alert table.
+    Dim AlertColumns As String() = {"Type", "Action", "Threshold", "ResetThreshold", "Limit", "EmailName"}
     Dim cr As String = System.Environment.NewLine
 
     Private Sub AddForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim Counter As Integer
 
-        For Each ColumnName As String In New String() {"Type", "Action", "Threshold", "ResetThreshold", "Limit", "EmailName"}
+        For Each ColumnName As String In AlertColumns
             AlertList.Columns.Add(ColumnName, System.Type.GetType("System.String"))
         Next
 
@@ -36,7 +38,7 @@ Public Class Add
             For Counter = 1 To Main.AlertTable.Rows.Count - 1
                 Main.AlertTableRow = Main.AlertTable.Rows(Counter)
                 If Main.AlertTableRow("Name") = Main.AddFormEdit Then
-                    AlertList.Rows.Add(Main.AlertTableRow("Type"), Main.AlertTableRow("Action"), Main.AlertTableRow("Threshold"), Main.AlertTableRow("ResetThreshold"), Main.AlertTableRow("Limit"), Main.AlertTableRow("EmailName"))
+                    AlertList.Rows.Add(AlertColumns.Select(Function(ColumnName) Main.AlertTableRow(ColumnName)).ToArray())
                 End If
             Next
         End If
@@ -186,7 +188,7 @@ Public Class Add
         Next
         For Counter = 0 To AlertList.Rows.Count - 1
             Main.AlertTableRow = Main.AlertTable.NewRow
-            For Each ColumnName As String In New String() {"Type", "Action", "Threshold", "ResetThreshold", "Limit", "EmailName"}
+            For Each ColumnName As String In AlertColumns
                 Main.AlertTableRow(ColumnName) = AlertList.Rows(Counter)(ColumnName)
             Next
             Main.AlertTableRow("Name") = TextName.Text

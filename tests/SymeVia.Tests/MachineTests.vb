@@ -6,9 +6,7 @@ Public Class MachineTests
     End Function
 
     Private Shared Function SavedClient(ByVal Name As String) As XmlNode
-        Dim Settings As New XmlDocument
-        Settings.Load(Forms.Main.machinesXMLPath)
-        Return Settings.SelectSingleNode("/clients/client[name='" & Name & "']")
+        Return SavedSettings().SelectSingleNode("/clients/client[name='" & Name & "']")
     End Function
 
     <Fact>

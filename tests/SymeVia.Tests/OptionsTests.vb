@@ -1,12 +1,6 @@
 ''' <summary>The Options dialog: settings, e-mail accounts and templates, and the colour editor.</summary>
 Public Class OptionsTests
 
-    Private Shared Function Saved() As XmlDocument
-        Dim Settings As New XmlDocument
-        Settings.Load(Forms.Main.machinesXMLPath)
-        Return Settings
-    End Function
-
     <Fact>
     Public Sub AChangedOptionIsSavedAndAppliedToTheMainGrid()
         OnUI(Sub()
@@ -44,7 +38,7 @@ Public Class OptionsTests
                                                                      Typed(Dialog.EmailTo, "admin@localhost")
                                                                      Typed(Dialog.emailServer, "localhost")
                                                                  End Sub)
-                 Dim Accounts As XmlNodeList = Saved().SelectNodes("/clients/email")
+                 Dim Accounts As XmlNodeList = SavedSettings().SelectNodes("/clients/email")
                  Assert.Equal(1, Accounts.Count)
                  Assert.Equal({"Local SMTP", "localhost", "2525"}, {Accounts(0)("emailname").InnerText, Accounts(0)("emailserver").InnerText, Accounts(0)("emailsmtpport").InnerText})
                  Assert.Equal("localhost", Forms.Main.EmailTable.Rows(1)("EmailServer"))
@@ -71,8 +65,8 @@ Public Class OptionsTests
                  Assert.Equal("The account description 'Local SMTP' already exists.", Shown(3))
                  Assert.StartsWith("The following alerts are using the email account you are trying to remove.", Shown(4))
                  Assert.Contains("Machine Name: Mailed", Shown(4))
-                 Assert.Equal("127.0.0.1", Saved().SelectSingleNode("/clients/email")("emailserver").InnerText)
-                 Assert.Equal(1, Saved().SelectNodes("/clients/email").Count)
+                 Assert.Equal("127.0.0.1", SavedSettings().SelectSingleNode("/clients/email")("emailserver").InnerText)
+                 Assert.Equal(1, SavedSettings().SelectNodes("/clients/email").Count)
                  Assert.Equal(2, Forms.Main.EmailTable.Rows.Count)
              End Sub)
     End Sub
@@ -91,7 +85,7 @@ Public Class OptionsTests
                                                                        Assert.Equal({"%name is back", Body}, {Dialog.TxtEmailSubject.Text, Dialog.TxtEmailBody.Text})
                                                                        Typed(Dialog.TxtEmailSubject, "")
                                                                    End Sub)
-                 Assert.Null(Saved().SelectSingleNode("/clients/onlineemailsubject"))
+                 Assert.Null(SavedSettings().SelectSingleNode("/clients/onlineemailsubject"))
                  Assert.Equal("First line%20Second line", Forms.Main.Decrypt(Setting("onlineemailbody")))
              End Sub)
     End Sub

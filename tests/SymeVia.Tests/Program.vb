@@ -257,10 +257,15 @@ Friend Module Program
         Return Forms.Main.DG.Rows(RowIndex(Name)).DefaultCellStyle.BackColor.ToArgb()
     End Function
 
-    Public Function Setting(ByVal Name As String) As String
+    ''' <summary>machines.xml as the program has saved it.</summary>
+    Public Function SavedSettings() As XmlDocument
         Dim Settings As New XmlDocument
         Settings.Load(Forms.Main.machinesXMLPath)
-        Return Settings.SelectSingleNode("/clients/" & Name).InnerText
+        Return Settings
+    End Function
+
+    Public Function Setting(ByVal Name As String) As String
+        Return SavedSettings().SelectSingleNode("/clients/" & Name).InnerText
     End Function
 
 End Module

@@ -43,8 +43,7 @@ Public Class SettingsTests
 
     ''' <summary>Checks machines.xml holds the settings brought up to the current form.</summary>
     Private Shared Sub AssertUpgraded()
-        Dim Settings As New XmlDocument
-        Settings.Load(Forms.Main.machinesXMLPath)
+        Dim Settings As XmlDocument = SavedSettings()
         Assert.Equal(Forms.Main.LLProductVersion, Settings.SelectSingleNode("/clients/machinesversion").InnerText)
         Assert.Empty(Options.Where(Function(Name) Settings.SelectSingleNode("/clients/" & Name) Is Nothing))
         Assert.Null(Settings.SelectSingleNode("/clients/emailserver"))
@@ -67,9 +66,7 @@ Public Class SettingsTests
                  InOptions(Function(Dialog) Dialog.MainOptions, Sub(Dialog) Dialog.Button3.PerformClick())
                  Dim Exported As New XmlDocument
                  Exported.Load(Export)
-                 Dim Current As New XmlDocument
-                 Current.Load(Forms.Main.machinesXMLPath)
-                 Assert.Equal(Current.OuterXml, Exported.OuterXml)
+                 Assert.Equal(SavedSettings().OuterXml, Exported.OuterXml)
              End Sub)
     End Sub
 
