@@ -441,7 +441,7 @@ Partial Public Class Main
                             If AlertRow("Tripped") = False And AlertRow("Threshold") <= OfflineSeconds And AlertRow("Action") = "sound" Then
                                 If OfflineAlertSound = True Then
                                     OfflinePlayer = New Media.SoundPlayer
-                                    OfflinePlayer.SoundLocation = "resources\offlinealert.wav"
+                                    OfflinePlayer.SoundLocation = "resources/offlinealert.wav"
                                     OfflinePlayer.Play()
                                 End If
                                 ' Tripped is set even when OfflineAlertSound is off, so the alert
@@ -488,7 +488,7 @@ Partial Public Class Main
                             If AlertRow("Tripped") = True And AlertRow("Action") = "sound" Then
                                 If OnlineAlertSound = True Then
                                     OnlinePlayer = New Media.SoundPlayer
-                                    OnlinePlayer.SoundLocation = "resources\onlinealert.wav"
+                                    OnlinePlayer.SoundLocation = "resources/onlinealert.wav"
                                     OnlinePlayer.Play()
                                 End If
                                 AlertRow("Tripped") = False
@@ -553,7 +553,7 @@ Partial Public Class Main
                             If AlertRow("Tripped") = False And AlertRow("Action") = "sound" And AlertRow("Limit") <= LatencySeconds Then
                                 If LatencyAlertSound = True Then
                                     LatencyPlayer = New Media.SoundPlayer
-                                    LatencyPlayer.SoundLocation = "resources\latencyalert.wav"
+                                    LatencyPlayer.SoundLocation = "resources/latencyalert.wav"
                                     LatencyPlayer.Play()
                                 End If
                                 AlertRow("Tripped") = True
@@ -606,7 +606,7 @@ Partial Public Class Main
                             If AlertRow("Tripped") = True And AvgLatency <= AlertRow("ResetThreshold") And AlertRow("Action") = "sound" Then
                                 If LatencyAlertOKSound = True Then
                                     LatencyOKPlayer = New Media.SoundPlayer
-                                    LatencyOKPlayer.SoundLocation = "resources\latencyok.wav"
+                                    LatencyOKPlayer.SoundLocation = "resources/latencyok.wav"
                                     LatencyOKPlayer.Play()
                                 End If
                                 AlertRow("Tripped") = False
@@ -660,7 +660,7 @@ Partial Public Class Main
                             If AlertRow("Tripped") = False And AlertRow("Action") = "sound" And AlertRow("Limit") <= LossSeconds Then
                                 If LossAlertSound = True Then
                                     LossPlayer = New Media.SoundPlayer
-                                    LossPlayer.SoundLocation = "resources\lossalert.wav"
+                                    LossPlayer.SoundLocation = "resources/lossalert.wav"
                                     LossPlayer.Play()
                                 End If
                                 AlertRow("Tripped") = True
@@ -709,7 +709,7 @@ Partial Public Class Main
                             If AlertRow("Tripped") = True And LossPercent <= AlertRow("ResetThreshold") And AlertRow("Action") = "sound" Then
                                 If LossAlertOKSound = True Then
                                     LossOKPlayer = New Media.SoundPlayer
-                                    LossOKPlayer.SoundLocation = "resources\lossok.wav"
+                                    LossOKPlayer.SoundLocation = "resources/lossok.wav"
                                     LossOKPlayer.Play()
                                 End If
                                 AlertRow("Tripped") = False

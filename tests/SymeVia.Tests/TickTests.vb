@@ -37,6 +37,17 @@ Public Class TickTests
     End Sub
 
     <Fact>
+    Public Sub AnOfflineSoundAlertTripsAndTheProgramRunsOn()
+        OnUI(Sub()
+                 StartProgram(Sub(Settings) AddXml(Settings, ClientXml("Gone", "gone.invalid", AlertXml("offline", "sound", 0))))
+                 Tick()
+                 ' The sound loads on a pool thread: a file it can't find there ends the program.
+                 Pause(1000)
+                 Assert.True(Forms.Main.AlertTable.Select("Name = 'Gone'")(0)("Tripped"))
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub TrippedLatencyAlertsGiveTheirGradientColour()
         OnUI(Sub()
                  ' Two of three visual latency alerts trip: half way from latency1row to latency2row.
