@@ -460,14 +460,14 @@ Partial Public Class Main
                                     SetMailInfo(AlertRow("EmailName"))
                                     SendMailInfo(6) = ParseString(OfflineAlertEmailSubject, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), "", (Str(AlertRow("Threshold")) & " seconds"), "")
                                     SendMailInfo(7) = ParseString(OfflineAlertEmailBody, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), "", (Str(AlertRow("Threshold")) & " seconds"), "")
-                                    oOutputThread = New Thread(New ThreadStart(AddressOf SendMail))
+                                    oOutputThread = New Thread(New ParameterizedThreadStart(AddressOf SendMail))
 
                                     Try
                                         With oOutputThread
                                             .Name = Str(RowIndex) & "email"
                                             .Priority = ThreadPriority.BelowNormal
                                             .IsBackground = True
-                                            .Start()
+                                            .Start(SendMailInfo.Clone())
                                         End With
                                     Catch ex As Exception
                                         If Devmode = True Then
@@ -505,14 +505,14 @@ Partial Public Class Main
                                     SetMailInfo(AlertRow("EmailName"))
                                     SendMailInfo(6) = ParseString(OnlineAlertEmailSubject, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), "", "", "")
                                     SendMailInfo(7) = ParseString(OnlineAlertEmailBody, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), "", "", "")
-                                    oOutputThread = New Thread(New ThreadStart(AddressOf SendMail))
+                                    oOutputThread = New Thread(New ParameterizedThreadStart(AddressOf SendMail))
 
                                     Try
                                         With oOutputThread
                                             .Name = Str(RowIndex) & "email"
                                             .Priority = ThreadPriority.BelowNormal
                                             .IsBackground = True
-                                            .Start()
+                                            .Start(SendMailInfo.Clone())
                                         End With
                                     Catch ex As Exception
                                         If Devmode = True Then
@@ -569,14 +569,14 @@ Partial Public Class Main
                                     SetMailInfo(AlertRow("EmailName"))
                                     SendMailInfo(6) = ParseString(LatencyAlertEmailSubject, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("Threshold")) & "ms", Str(AlertRow("Limit")), "")
                                     SendMailInfo(7) = ParseString(LatencyAlertEmailBody, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("Threshold")) & "ms", Str(AlertRow("Limit")), "")
-                                    oOutputThread = New Thread(New ThreadStart(AddressOf SendMail))
+                                    oOutputThread = New Thread(New ParameterizedThreadStart(AddressOf SendMail))
 
                                     Try
                                         With oOutputThread
                                             .Name = Str(RowIndex) & "email"
                                             .Priority = ThreadPriority.BelowNormal
                                             .IsBackground = True
-                                            .Start()
+                                            .Start(SendMailInfo.Clone())
                                         End With
                                     Catch ex As Exception
                                         If Devmode = True Then
@@ -623,14 +623,14 @@ Partial Public Class Main
                                     SetMailInfo(AlertRow("EmailName"))
                                     SendMailInfo(6) = ParseString(LatencyAlertEmailResetSubject, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("ResetThreshold")) & "ms", "", "")
                                     SendMailInfo(7) = ParseString(LatencyAlertEmailResetBody, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("ResetThreshold")) & "ms", "", "")
-                                    oOutputThread = New Thread(New ThreadStart(AddressOf SendMail))
+                                    oOutputThread = New Thread(New ParameterizedThreadStart(AddressOf SendMail))
 
                                     Try
                                         With oOutputThread
                                             .Name = Str(RowIndex) & "email"
                                             .Priority = ThreadPriority.BelowNormal
                                             .IsBackground = True
-                                            .Start()
+                                            .Start(SendMailInfo.Clone())
                                         End With
                                     Catch ex As Exception
                                         If Devmode = True Then
@@ -676,14 +676,14 @@ Partial Public Class Main
                                     SetMailInfo(AlertRow("EmailName"))
                                     SendMailInfo(6) = ParseString(LossAlertEmailSubject, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("Threshold")) & "%", Str(AlertRow("Limit")), Str(Math.Round(LossPercent, 2)) & "%")
                                     SendMailInfo(7) = ParseString(LossAlertEmailBody, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("Threshold")) & "%", Str(AlertRow("Limit")), Str(Math.Round(LossPercent, 2)) & "%")
-                                    oOutputThread = New Thread(New ThreadStart(AddressOf SendMail))
+                                    oOutputThread = New Thread(New ParameterizedThreadStart(AddressOf SendMail))
 
                                     Try
                                         With oOutputThread
                                             .Name = Str(RowIndex) & "email"
                                             .Priority = ThreadPriority.BelowNormal
                                             .IsBackground = True
-                                            .Start()
+                                            .Start(SendMailInfo.Clone())
                                         End With
                                     Catch ex As Exception
                                         If Devmode = True Then
@@ -725,14 +725,14 @@ Partial Public Class Main
                                 If LossAlertOKEmail = True Then
                                     SendMailInfo(6) = ParseString(LossAlertEmailResetSubject, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("ResetThreshold")) & "ms", "", Str(Math.Round(LossPercent, 2)) & "%")
                                     SendMailInfo(7) = ParseString(LossAlertEmailResetBody, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("ResetThreshold")) & "ms", "", Str(Math.Round(LossPercent, 2)) & "%")
-                                    oOutputThread = New Thread(New ThreadStart(AddressOf SendMail))
+                                    oOutputThread = New Thread(New ParameterizedThreadStart(AddressOf SendMail))
 
                                     Try
                                         With oOutputThread
                                             .Name = Str(RowIndex) & "email"
                                             .Priority = ThreadPriority.BelowNormal
                                             .IsBackground = True
-                                            .Start()
+                                            .Start(SendMailInfo.Clone())
                                         End With
                                     Catch ex As Exception
                                         If Devmode = True Then

@@ -307,7 +307,9 @@ Partial Public Class Main
 
     End Sub
 
-    Sub SendMail()
+    Sub SendMail(Optional ByVal MailInfo As Object = Nothing)
+        ' A thread is handed its own copy, as the next alert of the tick fills SendMailInfo anew.
+        Dim SendMailInfo() As String = If(MailInfo, Me.SendMailInfo)
         Dim oMsg As New System.Net.Mail.MailMessage
         oMsg.IsBodyHtml = True
         oMsg.From = New System.Net.Mail.MailAddress(SendMailInfo(0)) 'From

@@ -23,6 +23,7 @@ Partial Public Class Options
         Dim Counter As Integer
         ' Starts at row 1, so row 0 is never offered in the list. With fewer than two rows nothing
         ' is added. This also leaves Main.PingTableRow pointing at the last row.
+        ComboDefaultGraph.Items.Clear()
         For Counter = 1 To Main.PingTable.Rows.Count - 1 Step 1
             Main.PingTableRow = Main.PingTable.Rows(Counter)
             ComboDefaultGraph.Items.Add(Main.PingTableRow.Item("Name"))

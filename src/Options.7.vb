@@ -264,8 +264,6 @@ Partial Public Class Options
             ' also written only when it is non-empty.
             If EmailUsername.Text <> "" Then
                 If emailPassword.Text <> "" Then
-                    Me.Text = Main.Encrypt(emailPassword.Text)
-
                     ' The password is stored through Main.Encrypt, not as plain text.
                     tText += "<emailpassword>" & Main.Encrypt(emailPassword.Text) & "</emailpassword>" & NewLine
                 End If

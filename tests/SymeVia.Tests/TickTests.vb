@@ -100,6 +100,20 @@ Public Class TickTests
              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub TwoEmailAlertsOfOneTickEachSendTheirOwnMessage()
+        OnUI(Sub()
+                 StartProgram(Sub(Settings)
+                                  AddXml(Settings, AccountXml("Local SMTP"))
+                                  AddXml(Settings, ClientXml("Web Server", "127.0.0.1", AlertXml("latency", "email", 0, Account:="Local SMTP")))
+                                  AddXml(Settings, ClientXml("Gone Box", "gone.invalid", AlertXml("offline", "email", 0, Account:="Local SMTP")))
+                              End Sub)
+                 Tick()
+                 Assert.True(MailReceived("Subject: Gone Box is offline"))
+                 Assert.True(MailReceived("Subject: Web Server latency above  0ms"))
+             End Sub)
+    End Sub
+
     ''' <summary>The web monitor on, with its graph, exporting at every tick.</summary>
     Private Shared Sub WebMonitorOn(ByVal Settings As XmlDocument)
         SetSetting(Settings, "webmonitor", "true")
