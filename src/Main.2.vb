@@ -447,7 +447,9 @@ Partial Public Class Main
         End If
         DGChangeCell()
         ScaleWindow()
-        If startMinimized = True Then
+        ' Mono waits forever to map a window that Main_Resize takes out of the taskbar while it is
+        ' minimized before it was first shown: a start to the tray is minimized once shown (Main_Shown).
+        If startMinimized = True And MinimizeToTray = False Then
             WindowState = FormWindowState.Minimized
         End If
     End Sub

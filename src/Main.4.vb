@@ -466,6 +466,11 @@ Partial Public Class Main
     End Sub
 
 
+    Private Sub Main_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        ' Posted, so that Mono has finished showing the window before it is minimized (see init).
+        If startMinimized = True And MinimizeToTray = True Then BeginInvoke(New MethodInvoker(Sub() WindowState = FormWindowState.Minimized))
+    End Sub
+
     Private Sub menuItemShow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles menuItemShow.Click
         ' Main_Resize then hides the tray icon and puts the window back in the taskbar. Where the
         ' window is Normal already (Mono shows it again once it leaves the taskbar), no Resize

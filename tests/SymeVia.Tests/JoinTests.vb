@@ -25,6 +25,23 @@ Public Class JoinTests
     End Sub
 
     <Fact>
+    Public Sub StartedMinimizedToTheTrayTheWindowComesBackByShow()
+        OnUI(Sub()
+                 StartProgram(Sub(Settings)
+                                  SetSetting(Settings, "startminimized", "true")
+                                  SetSetting(Settings, "minimizetotray", "true")
+                              End Sub)
+                 Dim Window As Global.SymeVia.Main = Forms.Main
+                 Assert.Equal({"Your license has been revoked. Please contact Zenbenex Computer Services Inc. for more information.", "Options"}, Shown)
+                 Assert.True(WaitFor(Function() Member(Window, "trayIcon").Visible))
+                 Assert.False(Window.ShowInTaskbar)
+                 Member(Window, "menuItemShow").PerformClick()
+                 Assert.True(WaitFor(Function() Window.ShowInTaskbar))
+                 Assert.False(Member(Window, "trayIcon").Visible)
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SendTestEmailSendsThroughTheSelectedAccount()
         OnUI(Sub()
                  StartProgram(Sub(Settings) AddXml(Settings, AccountXml("Local SMTP")))

@@ -29,20 +29,27 @@ Friend Module Program
         End Get
     End Property
 
-    ''' <summary>Runs Action on the UI thread and passes on what failed there.</summary>
+    ''' <summary>
+    ''' Runs Action on the UI thread and passes on what failed there. A UI thread that hangs fails
+    ''' the test after a minute and is left behind; the next test starts on a new one.
+    ''' </summary>
     Public Sub OnUI(ByVal Action As Action)
         If Pump Is Nothing Then StartPump()
         Dim Failure As ExceptionDispatchInfo = Nothing
-        Pump.Invoke(New MethodInvoker(Sub()
-                                          Handlers.Clear()
-                                          HandlerFailure = Nothing
-                                          Try
-                                              Action()
-                                          Catch ex As Exception
-                                              Failure = ExceptionDispatchInfo.Capture(ex)
-                                          End Try
-                                          If HandlerFailure IsNot Nothing Then Failure = HandlerFailure
-                                      End Sub))
+        Dim Done As IAsyncResult = Pump.BeginInvoke(New MethodInvoker(Sub()
+                                                                          Handlers.Clear()
+                                                                          HandlerFailure = Nothing
+                                                                          Try
+                                                                              Action()
+                                                                          Catch ex As Exception
+                                                                              Failure = ExceptionDispatchInfo.Capture(ex)
+                                                                          End Try
+                                                                          If HandlerFailure IsNot Nothing Then Failure = HandlerFailure
+                                                                      End Sub))
+        If Not Done.AsyncWaitHandle.WaitOne(60000) Then
+            Pump = Nothing
+            Throw New TimeoutException("The program hung.")
+        End If
         If Failure IsNot Nothing Then Failure.Throw()
     End Sub
 
