@@ -132,6 +132,9 @@ Public Class Log
         ' again.
         DrawDataGrid()
     End Sub
+    Private Sub Log_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        Main.KeepOnScreen(Me)
+    End Sub
     Private Sub Log_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         ' Move all the buttons and datagrid around
         DG.Height = Me.ClientSize.Height - Me.ControlHeight
@@ -139,7 +142,8 @@ Public Class Log
         LogClose.Location = New Point(LogClose.Location.X, Me.ClientSize.Height - 20)
         LogClear.Location = New Point(LogClear.Location.X, Me.ClientSize.Height - 20)
         ButtonExport.Location = New Point(ButtonExport.Location.X, Me.ClientSize.Height - 20)
-        Dim Width = 630
+        ' As wide as the buttons, which Mono scales up with its wider font: 630 on .NET.
+        Dim Width = LogClose.Right + 32
         ' This local hides the field. It holds the title bar and border height, so the form can
         ' never be taller than the screen.
         Dim ControlHeight As Integer = Me.Height - Me.ClientSize.Height

@@ -461,6 +461,15 @@ Partial Public Class Main
     Public Function EmbeddedIcon(ByVal Name As String) As System.Drawing.Icon
         Return New System.Drawing.Icon(System.Reflection.Assembly.GetExecutingAssembly().GetManifestResourceStream(Name))
     End Function
+
+    ''' <summary>
+    ''' Moves a dialog wholly onto its screen's working area, where .NET keeps a CenterParent
+    ''' dialog. Mono centres it on its owner after Load, partly off the screen if need be.
+    ''' </summary>
+    Public Sub KeepOnScreen(ByVal Dialog As Form)
+        Dim Area As Rectangle = Screen.FromControl(Dialog).WorkingArea
+        Dialog.Location = New Point(Math.Max(Area.Left, Math.Min(Dialog.Left, Area.Right - Dialog.Width)), Math.Max(Area.Top, Math.Min(Dialog.Top, Area.Bottom - Dialog.Height)))
+    End Sub
 #End Region
 
 End Class

@@ -24,6 +24,10 @@ Partial Public Class Options
 
     End Sub
 
+    Private Sub Options_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+        Main.KeepOnScreen(Me)
+    End Sub
+
 #End Region
 
 End Class

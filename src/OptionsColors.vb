@@ -7,6 +7,7 @@ Public Class OptionsColors
     Private Sub OptionsColors_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The grid edits Main.ColorTable itself, which is the table SaveChanges writes out.
         ColorDataGrid.DataSource = Main.ColorTable
+        ColorDataGrid.DefaultCellStyle.Padding = New Padding(0, -3, 0, -3) 'Mono draws no text taller than its cell; .NET takes a negative padding as 0
         DrawDataGrid()
     End Sub
 

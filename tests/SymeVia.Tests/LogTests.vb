@@ -18,6 +18,25 @@ Public Class LogTests
         InOptions(Function(Dialog) Dialog.MainOptions, Sub(Dialog) Dialog.ViewLog.PerformClick())
     End Sub
 
+    <Fact>
+    Public Sub OptionsAndTheLogOpenWhollyOnTheScreen()
+        OnUI(Sub()
+                 StartProgram()
+                 Dim Placed As New List(Of Rectangle)
+                 Answer("Alert Log", Sub(Window)
+                                         Placed.Add(Window.Bounds)
+                                         Assert.InRange(CType(Window, Global.SymeVia.Log).LogClose.Right, 0, Window.ClientSize.Width)
+                                         Window.Close()
+                                     End Sub)
+                 InOptions(Function(Dialog) Dialog.MainOptions, Sub(Dialog)
+                                                                    Placed.Add(Dialog.Bounds)
+                                                                    Dialog.ViewLog.PerformClick()
+                                                                End Sub)
+                 Assert.Equal(2, Placed.Count)
+                 Assert.All(Placed, Sub(Bounds) Assert.True(Screen.PrimaryScreen.WorkingArea.Contains(Bounds), Bounds.ToString()))
+             End Sub)
+    End Sub
+
     Private Shared Function Entries(ByVal Viewer As Global.SymeVia.Log) As String()
         Return Viewer.DG.Rows.Cast(Of DataGridViewRow).Select(Function(Entry) CStr(Entry.Cells(1).Value) & " " & CStr(Entry.Cells(3).Value)).ToArray()
     End Function
