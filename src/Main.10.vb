@@ -723,6 +723,7 @@ Partial Public Class Main
                             If AlertRow("Tripped") = True And LossPercent <= AlertRow("ResetThreshold") And AlertRow("Action") = "email" Then
 
                                 If LossAlertOKEmail = True Then
+                                    SetMailInfo(AlertRow("EmailName"))
                                     SendMailInfo(6) = ParseString(LossAlertEmailResetSubject, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("ResetThreshold")) & "ms", "", Str(Math.Round(LossPercent, 2)) & "%")
                                     SendMailInfo(7) = ParseString(LossAlertEmailResetBody, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("ResetThreshold")) & "ms", "", Str(Math.Round(LossPercent, 2)) & "%")
                                     oOutputThread = New Thread(New ParameterizedThreadStart(AddressOf SendMail))
