@@ -81,8 +81,6 @@ Public Class JoinTests
                  StartProgram()
                  Dim Listed As New List(Of Object)
                  InOptions(Function(Dialog) Dialog.TabGraphOptions, Sub(Dialog) Listed.Clear())
-                 ' Time for the answerer to see the closed dialog, so that it answers the next one.
-                 Pause(200)
                  InOptions(Function(Dialog) Dialog.TabGraphOptions, Sub(Dialog) Listed.AddRange(Dialog.ComboDefaultGraph.Items.Cast(Of Object)))
                  Assert.Equal({"Primary Heartbeat", "Secondary Heartbeat"}, Listed)
              End Sub)

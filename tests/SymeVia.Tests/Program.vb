@@ -96,6 +96,8 @@ Friend Module Program
                                                              If HandlerFailure Is Nothing Then HandlerFailure = ExceptionDispatchInfo.Capture(ex)
                                                              Window.Close()
                                                          End Try
+                                                         ' The window is closed now: if it opens again, it is answered again.
+                                                         Handling.Remove(Window)
                                                      End Sub))
             End If
         Next
