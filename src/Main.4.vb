@@ -452,6 +452,10 @@ Partial Public Class Main
         ' requested for 5000 ms.
         If Me.WindowState = FormWindowState.Minimized And MinimizeToTray = True Then
             trayIcon.Visible = True
+            ' Mono makes the window anew as ShowInTaskbar changes, and the grid then builds its
+            ' columns again from PingTable, all shown and 100 wide. Painted so in the tray, it
+            ' would keep the scroll bars it takes for them; hidden, it isn't painted.
+            DG.Visible = False
             Me.ShowInTaskbar = False
             If BalloonAlerts = True Then
                 trayIcon.BalloonTipText = "SymeVia Monitor: Right Click for Options"
@@ -460,7 +464,12 @@ Partial Public Class Main
         ElseIf Me.WindowState = FormWindowState.Normal And initDone = True Then
             GraphPanelWidth = GraphPanel.Width
             trayIcon.Visible = False
-            Me.ShowInTaskbar = True
+            ' Back in the taskbar, DrawDataGrid lays out the grid's columns that Mono built again.
+            If Not Me.ShowInTaskbar Then
+                Me.ShowInTaskbar = True
+                DrawDataGrid()
+                DG.Visible = True
+            End If
         End If
 
     End Sub

@@ -12,6 +12,8 @@ Public Class JoinTests
         OnUI(Sub()
                  StartProgram(Sub(Settings) SetSetting(Settings, "minimizetotray", "true"))
                  Dim Window As Global.SymeVia.Main = Forms.Main
+                 Dim Layout As Func(Of String) = Function() String.Join(", ", Window.DG.Columns.Cast(Of DataGridViewColumn).Where(Function(Column) Column.Visible).Select(Function(Column) Column.Name & "/" & Column.Width & "/" & Column.DefaultCellStyle.Alignment.ToString())) & "; rows shown " & Window.DG.DisplayedRowCount(False)
+                 Dim Before As String = Layout()
                  Window.WindowState = FormWindowState.Minimized
                  Assert.True(WaitFor(Function() Not Window.ShowInTaskbar))
                  Assert.True(Member(Window, "trayIcon").Visible)
@@ -19,6 +21,7 @@ Public Class JoinTests
                  Assert.True(WaitFor(Function() Window.ShowInTaskbar))
                  Assert.Equal(FormWindowState.Normal, Window.WindowState)
                  Assert.False(Member(Window, "trayIcon").Visible)
+                 Assert.Equal(Before, Layout())
                  Member(Window, "menuItemExit").PerformClick()
                  Assert.True(Window.IsDisposed)
              End Sub)
