@@ -259,8 +259,8 @@ Partial Public Class Main
     End Sub
 
     ''' <summary>
-    ''' Runs on the worker thread from UpdateIPs. It writes to PingTable and to the shared
-    ''' PingTableRow field, which init also uses.
+    ''' Runs on the worker thread from UpdateIPs. It writes to the shared PingTableRow field, which
+    ''' init also uses, and hands each IP to SetIP.
     ''' </summary>
     Public Sub UpdateIPsSub()
         Dim i As Integer
@@ -270,13 +270,21 @@ Partial Public Class Main
             ' Null and empty IP both count as unresolved. An IP that is already filled in is kept
             ' even if the address changes.
             If PingTableRow("IP") Is System.DBNull.Value Then
-                PingTableRow("IP") = GetIPfromHostname(PingTableRow("Address"))
+                SetIP(PingTableRow, GetIPfromHostname(PingTableRow("Address")))
             Else
                 If PingTableRow("IP") = "" Then
-                    PingTableRow("IP") = GetIPfromHostname(PingTableRow("Address"))
+                    SetIP(PingTableRow, GetIPfromHostname(PingTableRow("Address")))
                 End If
             End If
         Next
+    End Sub
+
+    ''' <summary>
+    ''' PingTable is the grid's data, and Mono's grid may not be changed from another thread: the
+    ''' IP is written on the window's own thread.
+    ''' </summary>
+    Private Sub SetIP(ByVal Row As DataRow, ByVal IP As String)
+        Me.BeginInvoke(New MethodInvoker(Sub() Row("IP") = IP))
     End Sub
 
 #End Region

@@ -428,7 +428,9 @@ Partial Public Class Main
                 UpdateInstall()
             End If
         End If
-        UpdateOptionsUpdateFields()
+        ' On the window's own thread: there Options is the form the user has, and Mono's forms
+        ' may not be built on this one.
+        Me.BeginInvoke(New MethodInvoker(AddressOf UpdateOptionsUpdateFields))
 
     End Sub
 

@@ -28,6 +28,8 @@ Public Class LicenceTests
             OnUI(Sub()
                      StartProgram()
                      InOptions(Function(Dialog) Dialog.TabUpdates, Sub(Dialog)
+                                                                       ' The check's own result fills the tab, not the timer's.
+                                                                       Dialog.LicenseTimer.Stop()
                                                                        Dialog.ButtonCheckForUpdate.PerformClick()
                                                                        Assert.True(WaitFor(Function() Dialog.LabelVersionCurrent.Text = "4.9.0"))
                                                                        ' The refused licence's version limit covers no version, so the

@@ -4,13 +4,23 @@ Imports System.Text.RegularExpressions
 Public Class TickTests
 
     <Fact>
-    Public Sub TicksGiveTheStatisticsOfAnAnsweringAndAnUnresolvableHost()
+    Public Sub TicksGiveTheIPsAndStatisticsOfAnAnsweringAndAnUnresolvableHost()
         OnUI(Sub()
                  StartProgram(Sub(Settings)
-                                  AddXml(Settings, ClientXml("Local", "127.0.0.1"))
+                                  AddXml(Settings, ClientXml("Local", "localhost"))
                                   AddXml(Settings, ClientXml("Gone", "gone.invalid"))
                               End Sub)
+                 ' The hourly look-up fills in the IPs left empty. The grid shows PingTable, and
+                 ' Mono's grid breaks when another thread changes it.
+                 Dim Writers As New List(Of Threading.Thread)
+                 Row("Local")("IP") = ""
+                 Row("Gone")("IP") = DBNull.Value
+                 AddHandler Forms.Main.PingTable.ColumnChanged, Sub(Source, Change) If Change.Column.ColumnName = "IP" Then Writers.Add(Threading.Thread.CurrentThread)
+                 Forms.Main.UpdateIPLast = Now.AddHours(-2)
                  Tick(2)
+                 Assert.True(WaitFor(Function() Writers.Count = 2))
+                 Assert.Equal({"127.0.0.1", "Unknown"}, {Row("Local")("IP"), Row("Gone")("IP")})
+                 Assert.All(Writers, Sub(Writer) Assert.Same(Threading.Thread.CurrentThread, Writer))
                  Dim Local As DataRow = Row("Local")
                  For Each Column As String In {"Curr", "Avg", "Min", "Max"}
                      Assert.Matches("^ \d{1,3}ms$", Local(Column))
