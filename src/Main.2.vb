@@ -423,7 +423,8 @@ Partial Public Class Main
         ' initTable runs only after all schemas are built.
         initTable()
 
-        ' The tray icon is created with this container so it is disposed along with it.
+        ' The tray icon is put in this container so it is disposed along with it, and leaves the
+        ' tray with the window. Mono's NotifyIcon(IContainer) drops its container, so it is added.
         components = New System.ComponentModel.Container()
         ctxtMenu = New System.Windows.Forms.ContextMenu()
         menuItemShow = New System.Windows.Forms.MenuItem()
@@ -435,6 +436,7 @@ Partial Public Class Main
         Dim i As Integer
         ctxtMenu.MenuItems.AddRange(New System.Windows.Forms.MenuItem() {menuItemShow, menuItemShowSeperator, menuItemExit})
         trayIcon = New System.Windows.Forms.NotifyIcon(components)
+        components.Add(trayIcon)
         trayIcon.Icon = EmbeddedIcon("SymeVia.SymeViaIcon256.ico")
         trayIcon.ContextMenu = ctxtMenu
         trayIcon.Text = "SymeVia Monitor"

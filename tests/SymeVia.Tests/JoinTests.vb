@@ -8,7 +8,7 @@ Public Class JoinTests
     End Function
 
     <Fact>
-    Public Sub TheTrayMenuShowsTheMinimizedWindowAgainAndExits()
+    Public Sub TheTrayMenuShowsTheMinimizedWindowAgainAndExitsFromTheTray()
         OnUI(Sub()
                  StartProgram(Sub(Settings) SetSetting(Settings, "minimizetotray", "true"))
                  Dim Window As Global.SymeVia.Main = Forms.Main
@@ -22,8 +22,13 @@ Public Class JoinTests
                  Assert.Equal(FormWindowState.Normal, Window.WindowState)
                  Assert.False(Member(Window, "trayIcon").Visible)
                  Assert.Equal(Before, Layout())
+                 Dim TrayIcon As NotifyIcon = Member(Window, "trayIcon")
+                 Window.WindowState = FormWindowState.Minimized
+                 Assert.True(WaitFor(Function() Not Window.ShowInTaskbar))
                  Member(Window, "menuItemExit").PerformClick()
                  Assert.True(Window.IsDisposed)
+                 ' Disposed with the window, the icon leaves the tray and lets go of its icon.
+                 Assert.Null(TrayIcon.Icon)
              End Sub)
     End Sub
 
