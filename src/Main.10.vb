@@ -42,7 +42,7 @@ Partial Public Class Main
         Dim LossSeconds As Integer
         Dim LossOKPlayer As Media.SoundPlayer
         Dim LossSpan, LicenseExpiry, WebExportElapsed As TimeSpan
-        Dim WebExportSeconds As Integer
+        Dim WebExportSeconds As Long
 
         'Update form title
         If Me.Text <> FormName Then
@@ -380,7 +380,7 @@ Partial Public Class Main
 
             'Check for offline alerts
             OfflineSpan = Now() - Date.Parse(PingTableRow("OfflineSince"))
-            OfflineSeconds = OfflineSpan.Hours * 3600 + OfflineSpan.Minutes * 60 + OfflineSpan.Seconds
+            OfflineSeconds = Int(OfflineSpan.TotalSeconds)
             OfflineFlag = False
 
             'Reset Counter variables
@@ -543,7 +543,7 @@ Partial Public Class Main
                             ' average must hold at 200 ms or more for 30 seconds before any action
                             ' runs.
                             LatencySpan = Now() - Date.Parse(AlertRow("OverThresholdSince"))
-                            LatencySeconds = LatencySpan.Hours * 3600 + LatencySpan.Minutes * 60 + LatencySpan.Seconds
+                            LatencySeconds = Int(LatencySpan.TotalSeconds)
                             If AlertRow("Action") = "visual" And AlertRow("Limit") <= LatencySeconds Then
                                 ' The visual count rises on every qualifying tick, not only the
                                 ' first, so the row colour keeps following the current state.
@@ -652,7 +652,7 @@ Partial Public Class Main
 
                         If LossPercent >= AlertRow("Threshold") Then
                             LossSpan = Now() - Date.Parse(AlertRow("OverThresholdSince"))
-                            LossSeconds = LossSpan.Hours * 3600 + LossSpan.Minutes * 60 + LossSpan.Seconds
+                            LossSeconds = Int(LossSpan.TotalSeconds)
                             If AlertRow("Action") = "visual" And AlertRow("Limit") <= LossSeconds Then
                                 LossTrippedCount = LossTrippedCount + 1
                                 AlertRow("Tripped") = True
@@ -724,8 +724,8 @@ Partial Public Class Main
 
                                 If LossAlertOKEmail = True Then
                                     SetMailInfo(AlertRow("EmailName"))
-                                    SendMailInfo(6) = ParseString(LossAlertEmailResetSubject, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("ResetThreshold")) & "ms", "", Str(Math.Round(LossPercent, 2)) & "%")
-                                    SendMailInfo(7) = ParseString(LossAlertEmailResetBody, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("ResetThreshold")) & "ms", "", Str(Math.Round(LossPercent, 2)) & "%")
+                                    SendMailInfo(6) = ParseString(LossAlertEmailResetSubject, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("ResetThreshold")) & "%", "", Str(Math.Round(LossPercent, 2)) & "%")
+                                    SendMailInfo(7) = ParseString(LossAlertEmailResetBody, PingTableRow("Name"), MachineListAddress(RowIndex), Now(), Str(AlertRow("ResetThreshold")) & "%", "", Str(Math.Round(LossPercent, 2)) & "%")
                                     oOutputThread = New Thread(New ParameterizedThreadStart(AddressOf SendMail))
 
                                     Try
@@ -932,7 +932,7 @@ Partial Public Class Main
 
         'Compute if the time elapsed is long enough to do a web refresh
         WebExportElapsed = Now - WebMonitorLastExported
-        WebExportSeconds = (WebExportElapsed.Hours * 3600) + (WebExportElapsed.Minutes * 60) + WebExportElapsed.Seconds
+        WebExportSeconds = Int(WebExportElapsed.TotalSeconds)
 
         ' The page is exported only while a heartbeat answers. WebMonitorLastExported does not
         ' move otherwise, so the first tick after recovery exports at once.

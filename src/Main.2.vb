@@ -33,8 +33,8 @@ Partial Public Class Main
             ' running.
             System.Diagnostics.Process.GetCurrentProcess().Kill()
         Catch
-            ' A failure to start the updater only reaches the console, and the user sees nothing.
-            Console.WriteLine(Err.GetException.Message)
+            ' A failure to start the updater is told to the user, and the program keeps running.
+            MessageBox.Show(Err.GetException.Message)
         End Try
 
     End Sub
@@ -259,11 +259,12 @@ Partial Public Class Main
     End Sub
 
     ''' <summary>
-    ''' Runs on the worker thread from UpdateIPs. It writes to the shared PingTableRow field, which
-    ''' init also uses, and hands each IP to SetIP.
+    ''' Runs on the worker thread from UpdateIPs, beside the tick that started it, and hands each IP
+    ''' to SetIP. It keeps its own PingTableRow: the tick's loop uses the shared field meanwhile.
     ''' </summary>
     Public Sub UpdateIPsSub()
         Dim i As Integer
+        Dim PingTableRow As DataRow
         ' Row 0 is skipped, so only rows from index 1 on are resolved.
         For i = 1 To PingTable.Rows.Count - 1
             PingTableRow = PingTable.Rows(i)
@@ -305,15 +306,14 @@ Partial Public Class Main
 #Region "Init"
     Public Sub init()
         Try
-            ' A file with the .new suffix replaces the updater executable at startup. These paths
-            ' are relative to the working directory, unlike the BaseDirectory paths used
-            ' elsewhere.
-            If IO.File.Exists("SymeVia Monitor Update.exe.new") Then
-                If IO.File.Exists("SymeVia Monitor Update.exe") Then
+            ' A file with the .new suffix replaces the updater executable at startup. The paths
+            ' are in the base directory, where UpdateInstall starts the updater.
+            If IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory & "SymeVia Monitor Update.exe.new") Then
+                If IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory & "SymeVia Monitor Update.exe") Then
                     ' File.Move fails if the target exists, so the old updater is deleted first.
-                    IO.File.Delete("SymeVia Monitor Update.exe")
+                    IO.File.Delete(AppDomain.CurrentDomain.BaseDirectory & "SymeVia Monitor Update.exe")
                 End If
-                IO.File.Move("SymeVia Monitor Update.exe.new", "SymeVia Monitor Update.exe")
+                IO.File.Move(AppDomain.CurrentDomain.BaseDirectory & "SymeVia Monitor Update.exe.new", AppDomain.CurrentDomain.BaseDirectory & "SymeVia Monitor Update.exe")
             End If
         Catch
             OutputErr(Err.GetException.Message)

@@ -253,9 +253,11 @@ Partial Public Class Main
             myprocess.StartInfo.RedirectStandardOutput = True
             myprocess.Start()
             Dim mystreamreader As StreamReader = myprocess.StandardOutput
+            ' The output is read before the wait, so a full pipe cannot hold the child. It is only
+            ' shown in dev mode; otherwise it is discarded.
+            Dim myoutput As String = mystreamreader.ReadToEnd()
             myprocess.WaitForExit()
-            ' The captured output is only shown in dev mode; otherwise it is discarded.
-            If Devmode = True Then MessageBox.Show(mystreamreader.ReadToEnd())
+            If Devmode = True Then MessageBox.Show(myoutput)
 
         Catch oops As Exception
             If Devmode = True Then MessageBox.Show(Err.GetException.Message)
@@ -271,8 +273,9 @@ Partial Public Class Main
             myprocess.StartInfo.RedirectStandardOutput = True
             myprocess.Start()
             Dim mystreamreader As StreamReader = myprocess.StandardOutput
+            Dim myoutput As String = mystreamreader.ReadToEnd()
             myprocess.WaitForExit()
-            If Devmode = True Then MessageBox.Show(mystreamreader.ReadToEnd())
+            If Devmode = True Then MessageBox.Show(myoutput)
         Catch oops As Exception
             If Devmode = True Then MessageBox.Show(Err.GetException.Message)
         End Try
@@ -329,8 +332,10 @@ Partial Public Class Main
             oMsg.Dispose()
             smtp = Nothing
         Catch ex As Exception
-            ' A failed send only shows a message; oMsg is then left undisposed.
+            ' A failed send shows a message, and releases the message and the client too.
             MessageBox.Show(ex.Message)
+            oMsg.Dispose()
+            smtp.Dispose()
         End Try
     End Sub
 

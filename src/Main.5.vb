@@ -21,15 +21,14 @@ Partial Public Class Main
             MessageBox.Show("Please make a selection first.")
         ElseIf PingTableRow("Name") <> "Primary Heartbeat" And PingTableRow("Name") <> "Secondary Heartbeat" Then
             DomDoc.Load(machinesXMLPath)
-            ' The name is inserted between single quotes, so a name containing an apostrophe
-            ' produces an XPath expression that does not parse.
-            NameQuery = "/clients/client[name='" & PingTableRow("Name") & "']"
+            ' The name goes in as an XPath literal, so a name with an apostrophe or quote matches.
+            NameQuery = "/clients/client[name=" & Options.XPathLiteral(PingTableRow("Name")) & "]"
             Dim root As XmlNode = DomDoc.SelectSingleNode(NameQuery)
 
             If root IsNot Nothing Then
                 root.ParentNode.RemoveChild(root)
             Else
-                MessageBox.Show("Error", "Can't find " & PingTableRow("Name"), MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
+                MessageBox.Show("Can't find " & PingTableRow("Name"), "Error", MessageBoxButtons.OK, MessageBoxIcon.Asterisk)
             End If
 
             DomDoc.Save(machinesXMLPath)
@@ -102,12 +101,11 @@ Partial Public Class Main
 
         NewLineChar = Environment.NewLine
         NewXMLLog = ""
-        NewXMLLog = NewLineChar & "<logentry>" & NewLineChar & "<datetime>" & AddDateTime & "</datetime>" & NewLineChar & "<name>" & AddMachineName & "</name>" & NewLineChar
-        NewXMLLog = NewXMLLog & "<address>" & AddMachineAddress & "</address>" & NewLineChar & "<event>" & AddEvent & "</event>" & NewLineChar & "</logentry>" & NewLineChar
+        ' Values are escaped, so a "<" or "&" in a name, address or event stays text.
+        NewXMLLog = NewLineChar & "<logentry>" & NewLineChar & "<datetime>" & AddDateTime & "</datetime>" & NewLineChar & "<name>" & System.Security.SecurityElement.Escape(AddMachineName) & "</name>" & NewLineChar
+        NewXMLLog = NewXMLLog & "<address>" & System.Security.SecurityElement.Escape(AddMachineAddress) & "</address>" & NewLineChar & "<event>" & System.Security.SecurityElement.Escape(AddEvent) & "</event>" & NewLineChar & "</logentry>" & NewLineChar
 
         NewDocFragment = TempLog.CreateDocumentFragment
-        ' Values are joined into the markup unescaped, so a "<" or "&" in any argument makes
-        ' InnerXml throw.
         NewDocFragment.InnerXml = NewXMLLog
         NewRoot = TempLog.DocumentElement
         NewRoot.AppendChild(NewDocFragment)

@@ -13,7 +13,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Draws the selected host's latency history onto the screen panel, the web status bitmap, or
     ''' both. The screen image goes to bmp2 and the web image to WebMonitorBMP. Both stay alive
-    ''' after this call.
+    ''' after this call, until the next call replaces and releases them.
     ''' </summary>
     Private Sub DrawGraph()
 
@@ -50,10 +50,8 @@ Partial Public Class Main
                 Dim PeriodAvg(PeriodSamples) As Integer
                 Dim PeriodAvgDev(PeriodSamples) As Integer
 
-                ' Both sums start at 1, not 0. That extra 1 is part of the total divided by
-                ' CurrSum below.
-                Dim AvgSum As Integer = 1
-                Dim AvgDevSum As Integer = 1
+                Dim AvgSum As Integer = 0
+                Dim AvgDevSum As Integer = 0
 
                 'Find totals for sample period
                 For Each AvgTableRow As DataRow In AvgTable.DefaultView.Table.Rows
@@ -112,8 +110,8 @@ Partial Public Class Main
 
                 Next
 
-                ' Integer assignment rounds half to even. With Avg values 20 and 30, (1 + 20 + 30)
-                ' / 2 = 25.5, which becomes 26. With no real readings (CurrSum = 0), both averages
+                ' Integer assignment rounds half to even. With Avg values 20 and 31, (20 + 31) / 2 =
+                ' 25.5, which becomes 26. With no real readings (CurrSum = 0), both averages
                 ' become 0.
                 If AvgSum <> 0 And CurrSum <> 0 Then
                     AvgSum = AvgSum / CurrSum
@@ -251,7 +249,8 @@ Partial Public Class Main
 
                                     GraphArea.DrawLine(pen, PointA, PointB)
 
-                                    'Dispose of the brush object.
+                                    'Dispose of the pen and brush objects.
+                                    pen.Dispose()
                                     brush.Dispose()
 
                                 Catch ex As Exception
@@ -428,7 +427,8 @@ Partial Public Class Main
 
                     ' Thresholds and text go onto bmp2 after the scale-down, so labels and
                     ' one-pixel lines are drawn at panel size rather than stretched with the
-                    ' samples.
+                    ' samples. The previous image is released first.
+                    If bmp2 IsNot Nothing Then bmp2.Dispose()
                     If GraphPanel.Height > 0 And GraphPanel.Width > 0 Then
                         bmp2 = New Bitmap(GraphPanel.Width, GraphPanel.Height)
                     Else
@@ -555,10 +555,12 @@ Partial Public Class Main
                     GraphArea2.DrawString(Str(Max) & "ms", New Font("Segoe UI", 8), LineColor.Brush, 0, 0)
                     GraphArea2.DrawString("0ms", New Font("Segoe UI", 8), LineColor.Brush, 0, bmp2.Height - 13)
 
-                    ' Invalidate only queues a repaint of the panel. bmp2 is kept because it is
-                    ' not disposed here, while bmp is no longer needed.
+                    ' Invalidate only queues a repaint of the panel. bmp2 is kept for it, while bmp
+                    ' and both Graphics are no longer needed.
                     GraphPanel.Invalidate()
 
+                    GraphArea2.Dispose()
+                    GraphArea.Dispose()
                     bmp.Dispose()
 
                 End If
@@ -668,7 +670,8 @@ Partial Public Class Main
 
                                 GraphArea.DrawLine(pen, PointA, PointB)
 
-                                'Dispose of the brush object.
+                                'Dispose of the pen and brush objects.
+                                pen.Dispose()
                                 brush.Dispose()
 
                             Catch ex As Exception
@@ -824,7 +827,9 @@ Partial Public Class Main
                     End If
 
                     ' WebMonitorBMP is replaced on every call and kept after it. Thresholds and
-                    ' text are drawn on it after scaling.
+                    ' text are drawn on it after scaling. The previous image is released, unless an
+                    ' export thread that may still be saving it runs.
+                    If WebMonitorBMP IsNot Nothing AndAlso (webmonitorExporterThread Is Nothing OrElse Not webmonitorExporterThread.IsAlive) Then WebMonitorBMP.Dispose()
                     WebMonitorBMP = New Bitmap(WebMonitorWidth, WebMonitorGraphHeight)
 
                     Dim GraphArea2 As Graphics = Graphics.FromImage(WebMonitorBMP)
@@ -832,6 +837,7 @@ Partial Public Class Main
 
                     ' The work bitmap is no longer needed once it has been scaled into
                     ' WebMonitorBMP.
+                    GraphArea.Dispose()
                     bmp.Dispose()
 
                     ' Latency thresholds are drawn on the web image without checking
@@ -930,6 +936,7 @@ Partial Public Class Main
                     GraphArea2.DrawString(Str(Max) & "ms", New Font("Segoe UI", 8), LineColor.Brush, 0, 0)
                     GraphArea2.DrawString("0ms", New Font("Segoe UI", 8), LineColor.Brush, 0, WebMonitorBMP.Height - 13)
 
+                    GraphArea2.Dispose()
                 End If
 
             Catch

@@ -320,7 +320,9 @@ Partial Public Class Main
 At310:
 
             ' Adds a machinesversion marker, deviationmode off and the graphcolor entry at the end
-            ' of /clients, after the defaults that were put at the front.
+            ' of /clients, after the defaults that were put at the front. A 3.1.0 file's own
+            ' marker is taken out first, so the file keeps one.
+            If tmpNode IsNot Nothing Then tmpNode.ParentNode.RemoveChild(tmpNode)
             tmpString = tmpCL & _
         "<machinesversion>3.2.0</machinesversion>" & tmpCL & _
         "<deviationmode>false</deviationmode>" & tmpCL

@@ -67,7 +67,7 @@ Partial Public Class Options
     End Function
 
     'builds an XPath string literal that may hold any quote characters
-    Private Function XPathLiteral(ByVal value As String) As String
+    Friend Shared Function XPathLiteral(ByVal value As String) As String
         ' XPath 1.0 has no escape inside a string literal, so the quote character is chosen to
         ' suit the value. Nothing is treated as empty, giving ''.
         If value Is Nothing Then value = ""

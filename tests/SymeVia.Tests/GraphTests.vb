@@ -25,8 +25,11 @@ Public Class GraphTests
                  Next
                  Assert.Equal(Forms.Main.GraphPanel.Size, Forms.Main.bmp2.Size)
                  Assert.Equal(100, Forms.Main.WebMonitorBMP.Height)
+                 Dim Replaced As Bitmap() = {Forms.Main.bmp2, Forms.Main.WebMonitorBMP}
                  RowClicked(Forms.Main.DG, RowIndex("Up"))
                  Assert.NotEqual(Red, Middle(Forms.Main.bmp2, Forms.Main.bmp2.Width - 1))
+                 ' The images a redraw replaces are released: a released one has no size.
+                 Assert.All(Replaced, Sub(Image) Assert.ThrowsAny(Of ArgumentException)(Function() Image.Width))
              End Sub)
     End Sub
 

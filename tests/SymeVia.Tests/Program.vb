@@ -192,8 +192,8 @@ Friend Module Program
     End Function
 
     ''' <summary>An e-mail account for the SMTP server on this machine.</summary>
-    Public Function AccountXml(ByVal Name As String) As String
-        Return "<email><emailname>" & Name & "</emailname><emailfrom>monitor@localhost</emailfrom><emailto>admin@localhost</emailto><emailserver>127.0.0.1</emailserver><emailsmtpport>2525</emailsmtpport></email>"
+    Public Function AccountXml(ByVal Name As String, Optional ByVal Recipient As String = "admin@localhost") As String
+        Return "<email><emailname>" & Name & "</emailname><emailfrom>monitor@localhost</emailfrom><emailto>" & Recipient & "</emailto><emailserver>127.0.0.1</emailserver><emailsmtpport>2525</emailsmtpport></email>"
     End Function
 
     ''' <summary>One tick of the ping timer, raised as the timer raises it, then time for its pings.</summary>

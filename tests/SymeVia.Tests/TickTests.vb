@@ -35,14 +35,15 @@ Public Class TickTests
     <Fact>
     Public Sub AnOfflineHostIsColouredAndLoggedUntilItAnswersAgain()
         OnUI(Sub()
-                 StartProgram(Sub(Settings) AddXml(Settings, ClientXml("Gone", "gone.invalid", AlertXml("offline", "visual", 0), AlertXml("offline", "log", 0))))
+                 ' The name holds an ampersand, which the log keeps as text.
+                 StartProgram(Sub(Settings) AddXml(Settings, ClientXml("R&amp;D", "gone.invalid", AlertXml("offline", "visual", 0), AlertXml("offline", "log", 0))))
                  Tick()
-                 Assert.Equal(Color.FromArgb(255, 0, 0).ToArgb(), BackColor("Gone"))
-                 Assert.Equal({"Gone: Offline"}, LogEvents())
-                 Row("Gone")("Address") = "127.0.0.1"
+                 Assert.Equal(Color.FromArgb(255, 0, 0).ToArgb(), BackColor("R&D"))
+                 Assert.Equal({"R&D: Offline"}, LogEvents())
+                 Row("R&D")("Address") = "127.0.0.1"
                  Tick(2)
-                 Assert.Equal({"Gone: Offline", "Gone: Online"}, LogEvents())
-                 Assert.Equal(Color.Black.ToArgb(), BackColor("Gone"))
+                 Assert.Equal({"R&D: Offline", "R&D: Online"}, LogEvents())
+                 Assert.Equal(Color.Black.ToArgb(), BackColor("R&D"))
              End Sub)
     End Sub
 
@@ -122,6 +123,24 @@ Public Class TickTests
                  Assert.True(MailReceived("Subject: Gone Box is offline"))
                  Assert.True(MailReceived("Subject: Web Server latency above  0ms"))
              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LossBackUnderItsResetThresholdIsMailedThroughTheAlertsOwnAccount()
+        OnUI(Sub()
+                 StartProgram(Sub(Settings)
+                                  AddXml(Settings, AccountXml("Loss Desk", "loss@localhost"))
+                                  AddXml(Settings, AccountXml("Other Desk", "other@localhost"))
+                                  AddXml(Settings, ClientXml("Steady", "127.0.0.1", AlertXml("packetloss", "email", 50, 40, Account:="Loss Desk")))
+                              End Sub)
+                 ' The loss alert has tripped, and another alert's e-mail filled the mail info since.
+                 Forms.Main.AlertTable.Select("Name = 'Steady'")(0)("Tripped") = True
+                 Forms.Main.SetMailInfo("Other Desk")
+                 Tick()
+                 Assert.True(MailReceived("Subject: Steady packet loss  0%"))
+             End Sub)
+        Dim Mail As String = File.ReadAllText(SmtpLog).Split({"END MESSAGE"}, StringSplitOptions.None).Single(Function(Message) Message.Contains("Subject: Steady packet loss  0%"))
+        Assert.Contains("To: loss@localhost", Mail)
     End Sub
 
     ''' <summary>The web monitor on, with its graph, exporting at every tick.</summary>
