@@ -93,7 +93,7 @@ Partial Public Class Options
     Public Sub OptionChange()
         ' Every element selected below must already exist in the settings file. If one is missing,
         ' or any other error occurs, the Catch ends the routine before Save, so none of this
-        ' round's changes reach the file.
+        ' round's changes reach the file, and tells the user.
         Try
             ' While LoadingData is True the form is being filled from the file, and nothing is
             ' written back.
@@ -106,11 +106,11 @@ Partial Public Class Options
                 If CheckLossAlertOKSound.Checked = True And CheckLossAlertSound.Checked = False Then CheckLossAlertOKSound.Checked = False
                 If CheckLossAlertOKEmail.Checked = True And CheckLossAlertEmail.Checked = False Then CheckLossAlertOKEmail.Checked = False
 
-                ' Both boxes hold text that is compared with numbers here. A value under 1 is
-                ' reset to 1 and the routine returns without saving. When the user is typing in
+                ' Both boxes hold text that is read as numbers here, an empty box as 0. A value under
+                ' 1 is reset to 1 and the routine returns without saving. When the user is typing in
                 ' this box, resetting it fires its TextChanged handler again, and that pass saves
                 ' with the corrected value.
-                If AveragingPeriod.Text < 1 Or AveragingPeriod.Text Is Nothing Then
+                If Val(AveragingPeriod.Text) < 1 Or AveragingPeriod.Text Is Nothing Then
                     AveragingPeriod.Text = 1 'default averaging period
                     Exit Sub
                 End If
@@ -118,7 +118,7 @@ Partial Public Class Options
                 ' example, with a period of 1, an interval of 1500 gives 1.5 > 1 and is reset to
                 ' 500. As above, the save only happens on the pass that TextChanged fires when the
                 ' box has focus.
-                If PingInterval.Text < 1 Or PingInterval.Text / 1000 > AveragingPeriod.Text Or PingInterval.Text Is Nothing Then
+                If Val(PingInterval.Text) < 1 Or Val(PingInterval.Text) / 1000 > Val(AveragingPeriod.Text) Or PingInterval.Text Is Nothing Then
                     PingInterval.Text = 500 'default ping interval
                     Exit Sub
                 End If
@@ -269,7 +269,8 @@ Partial Public Class Options
 
                 Main.DrawDataGrid()
             End If
-        Catch
+        Catch ex As Exception
+            MessageBox.Show("The options could not be saved: " & ex.Message)
         End Try
     End Sub
 

@@ -298,6 +298,8 @@ Partial Public Class Options
         DGEmail.CurrentCell = DGEmail(0, 0)
         DGEmail.ClearSelection()
         NewEmailAccountBool = True
+        ' The new account replaces no node: the name shown before is forgotten.
+        EmailNamePreviousValue = ""
         EmailName.Enabled = True
         EmailName.Text = ""
         emailServer.Text = ""
@@ -355,7 +357,7 @@ Partial Public Class Options
         ' When no node matches, the message is shown and then the table row is still removed and
         ' the file saved.
         If nodeDel Is Nothing Then
-            MessageBox.Show("Error", "Can't find " & Main.EmailTableRow.Item("EmailName"), MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("Can't find " & Main.EmailTableRow.Item("EmailName"), "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Else
             nodeDel.ParentNode.RemoveChild(nodeDel)
         End If
@@ -491,19 +493,28 @@ Partial Public Class Options
     Private Sub CheckStartWithWindows_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckStartWithWindows.CheckedChanged
         If CheckStartWithWindows.Focused = True Then
             Dim reg As RegistryKey
-            If CheckStartWithWindows.Checked = True Then
-                ' The Run key under HKEY_LOCAL_MACHINE applies to every user, and opening it for
-                ' writing needs administrator rights. The stored path is the executable in the
-                ' application's base directory.
-                reg = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
-                reg.SetValue("SymeVia Monitor", AppDomain.CurrentDomain.BaseDirectory() + "SymeVia Monitor.exe")
-                reg.Close()
-            Else
-                reg = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
-                ' Passing False means a value that is already absent raises no error.
-                reg.DeleteValue("SymeVia Monitor", False)
-                reg.Close()
-            End If
+            Try
+                If CheckStartWithWindows.Checked = True Then
+                    ' The Run key under HKEY_LOCAL_MACHINE applies to every user, and opening it for
+                    ' writing needs administrator rights. The stored path is the executable in the
+                    ' application's base directory.
+                    reg = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                    reg.SetValue("SymeVia Monitor", AppDomain.CurrentDomain.BaseDirectory() + "SymeVia Monitor.exe")
+                    reg.Close()
+                Else
+                    reg = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True)
+                    ' Passing False means a value that is already absent raises no error.
+                    reg.DeleteValue("SymeVia Monitor", False)
+                    reg.Close()
+                End If
+            Catch ex As Exception
+                ' Without the rights, or the key, the user is told and the box goes back unsaved.
+                ' It loses the focus first, so this handler does not run again.
+                MessageBox.Show("Start with Windows could not be changed: " & ex.Message)
+                Me.ActiveControl = Nothing
+                CheckStartWithWindows.Checked = Not CheckStartWithWindows.Checked
+                Exit Sub
+            End Try
             OptionChange()
 
 
@@ -557,6 +568,7 @@ Partial Public Class Options
     Private Sub installService()
         Dim Process As Process
         Dim Output As StreamReader
+        Dim OutputText As String
         Try
 
             Process = New Process()
@@ -570,19 +582,27 @@ Partial Public Class Options
             Process.StartInfo.RedirectStandardOutput = True
             Process.Start()
             Output = Process.StandardOutput
-            ' Blocks this worker thread until InstallUtil exits. The output is read only
-            ' afterwards.
+            ' The output is read first, so a full pipe cannot hold InstallUtil, then this worker
+            ' thread waits until it exits.
+            OutputText = Output.ReadToEnd
             Process.WaitForExit()
             If Main.Devmode = True Then
-                MessageBox.Show(Output.ReadToEnd)
+                MessageBox.Show(OutputText)
+            End If
+            ' A failed install is told, and the service is not started.
+            If Process.ExitCode <> 0 Then
+                MessageBox.Show("The service could not be installed." & Environment.NewLine & OutputText)
+                Exit Sub
             End If
         Catch Ex As Exception
             If Main.Devmode = True Then
                 MessageBox.Show(Err.GetException().Message)
+            Else
+                MessageBox.Show("The service could not be installed: " & Err.GetException().Message)
             End If
+            Exit Sub
         End Try
         Try
-            ' Runs even if the install step above threw, because each step has its own Try.
             Process = New Process()
             Process.StartInfo.FileName = "net"
             ' The service name is quoted because it contains spaces.
@@ -593,11 +613,13 @@ Partial Public Class Options
             Process.StartInfo.RedirectStandardOutput = True
             Process.Start()
             Output = Process.StandardOutput
+            OutputText = Output.ReadToEnd
             Process.WaitForExit()
             If Main.Devmode = True Then
-                MessageBox.Show(Output.ReadToEnd)
+                MessageBox.Show(OutputText)
+            ElseIf Process.ExitCode <> 0 Then
+                MessageBox.Show("The service is installed but could not be started." & Environment.NewLine & OutputText)
             Else
-                ' No exit code from net is checked before this message is shown.
                 MessageBox.Show("The service is installed and is running. The service must be restarted if changes to the configuration are made or changes will not be reflected in the service.")
             End If
 
@@ -610,6 +632,7 @@ Partial Public Class Options
     Private Sub uninstallService()
         Dim Process As Process
         Dim Output As StreamReader
+        Dim OutputText As String
         Try
 
             Process = New Process()
@@ -622,9 +645,10 @@ Partial Public Class Options
             Process.StartInfo.RedirectStandardOutput = True
             Process.Start()
             Output = Process.StandardOutput
+            OutputText = Output.ReadToEnd
             Process.WaitForExit()
             If Main.Devmode = True Then
-                MessageBox.Show(Output.ReadToEnd)
+                MessageBox.Show(OutputText)
             Else
                 MessageBox.Show("The service has been stopped and uninstalled.")
             End If

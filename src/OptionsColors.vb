@@ -18,8 +18,6 @@ Public Class OptionsColors
 
         ColorDataGrid.GridColor = Color.Gray
 
-        ColorDataGrid.Rows(0).DefaultCellStyle.ForeColor = Color.White
-
         ColorDataGrid.Columns(0).Width = 160
         ColorDataGrid.Columns(0).ReadOnly = True
         ColorDataGrid.Columns(1).Width = 30
@@ -36,6 +34,8 @@ Public Class OptionsColors
             ColorDataGrid.Rows(C).Height = 18
             ColorDataGrid.Rows(C).DefaultCellStyle.ForeColor = Color.Yellow
         Next
+        ' The first row is white, set after the loop that makes the others yellow.
+        ColorDataGrid.Rows(0).DefaultCellStyle.ForeColor = Color.White
 
         Dim RowColor As DataGridViewCellStyle
 
@@ -91,7 +91,12 @@ Public Class OptionsColors
                 ColorDataGrid.CurrentCell.Value = 0
                 MessageBox.Show("Error: RGB color values must be between 0 and 255")
             Else
-                SaveChanges()
+                ' A save that fails keeps the valid edit and tells why, apart from the range check.
+                Try
+                    SaveChanges()
+                Catch SaveEx As Exception
+                    MessageBox.Show("Error: the colors could not be saved. " & SaveEx.Message)
+                End Try
             End If
 
             ' Redrawing refreshes the sample cells after the edit.

@@ -6,9 +6,16 @@ Public Class OptionsTests
         OnUI(Sub()
                  StartProgram()
                  Assert.True(Forms.Main.DG.Columns(1).Visible)
-                 InOptions(Function(Dialog) Dialog.MainOptions, Sub(Dialog) Clicked(Dialog.CheckAddress))
+                 InOptions(Function(Dialog) Dialog.MainOptions, Sub(Dialog)
+                                                                    Clicked(Dialog.CheckAddress)
+                                                                    ' The Run key can't be written here, as without administrator rights.
+                                                                    Clicked(Dialog.CheckStartWithWindows)
+                                                                    Assert.False(Dialog.CheckStartWithWindows.Checked)
+                                                                End Sub)
                  Assert.Equal("false", Setting("tableaddress"))
                  Assert.False(Forms.Main.DG.Columns(1).Visible)
+                 Assert.StartsWith("Start with Windows could not be changed: ", Shown.Last())
+                 Assert.Equal("false", Setting("startwithwindows"))
              End Sub)
     End Sub
 
@@ -106,11 +113,19 @@ Public Class OptionsTests
                                             Assert.Equal(" 200", Setting("color[colorname='grid']/colorred"))
                                             Assert.Equal(Color.FromArgb(200, 100, 100), Forms.Main.GetColor("grid"))
                                             Editor.ColorDataGrid.CurrentCell.Value = 300
+                                            ' A colour in the file that lacks a value fails the save: the edit stays.
+                                            Dim Settings As XmlDocument = SavedSettings()
+                                            Dim Header As XmlNode = Settings.SelectSingleNode("/clients/color[colorname='header']")
+                                            Header.RemoveChild(Header("colorgreen"))
+                                            Settings.Save(Forms.Main.machinesXMLPath)
+                                            Editor.ColorDataGrid.CurrentCell.Value = 150
+                                            Assert.Equal(150, CInt(Editor.ColorDataGrid.CurrentCell.Value))
                                             Editor.Close()
                                         End Sub)
                  InOptions(Function(Dialog) Dialog.MainOptions, Sub(Dialog) Dialog.EditAlertRowColors.PerformClick())
-                 Assert.Contains("Error: RGB color values must be between 0 and 255", Shown)
+                 Assert.Equal("Error: RGB color values must be between 0 and 255", Shown(Shown.Count - 2))
                  Assert.NotEqual(" 300", Setting("color[colorname='grid']/colorred"))
+                 Assert.StartsWith("Error: the colors could not be saved.", Shown.Last())
              End Sub)
     End Sub
 
