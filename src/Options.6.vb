@@ -107,11 +107,12 @@ Partial Public Class Options
                 If CheckLossAlertOKEmail.Checked = True And CheckLossAlertEmail.Checked = False Then CheckLossAlertOKEmail.Checked = False
 
                 ' Both boxes hold text that is read as numbers here, an empty box as 0. A value under
-                ' 1 is reset to 1 and the routine returns without saving. When the user is typing in
-                ' this box, resetting it fires its TextChanged handler again, and that pass saves
-                ' with the corrected value.
+                ' 1 is reset to 1, selected so that the next key typed replaces it, and the routine
+                ' returns without saving. When the user is typing in this box, resetting it fires
+                ' its TextChanged handler again, and that pass saves with the corrected value.
                 If Val(AveragingPeriod.Text) < 1 Or AveragingPeriod.Text Is Nothing Then
                     AveragingPeriod.Text = 1 'default averaging period
+                    AveragingPeriod.SelectAll()
                     Exit Sub
                 End If
                 ' The ping interval divided by 1000 may not exceed the averaging period. For
@@ -120,6 +121,7 @@ Partial Public Class Options
                 ' box has focus.
                 If Val(PingInterval.Text) < 1 Or Val(PingInterval.Text) / 1000 > Val(AveragingPeriod.Text) Or PingInterval.Text Is Nothing Then
                     PingInterval.Text = 500 'default ping interval
+                    PingInterval.SelectAll()
                     Exit Sub
                 End If
 
