@@ -308,12 +308,13 @@ Partial Public Class Main
         Try
             ' A file with the .new suffix replaces the updater executable at startup. The paths
             ' are in the base directory, where UpdateInstall starts the updater.
-            If IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory & "SymeVia Monitor Update.exe.new") Then
-                If IO.File.Exists(AppDomain.CurrentDomain.BaseDirectory & "SymeVia Monitor Update.exe") Then
+            Dim Updater As String = AppDomain.CurrentDomain.BaseDirectory & "SymeVia Monitor Update.exe"
+            If IO.File.Exists(Updater & ".new") Then
+                If IO.File.Exists(Updater) Then
                     ' File.Move fails if the target exists, so the old updater is deleted first.
-                    IO.File.Delete(AppDomain.CurrentDomain.BaseDirectory & "SymeVia Monitor Update.exe")
+                    IO.File.Delete(Updater)
                 End If
-                IO.File.Move(AppDomain.CurrentDomain.BaseDirectory & "SymeVia Monitor Update.exe.new", AppDomain.CurrentDomain.BaseDirectory & "SymeVia Monitor Update.exe")
+                IO.File.Move(Updater & ".new", Updater)
             End If
         Catch
             OutputErr(Err.GetException.Message)
