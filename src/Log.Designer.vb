@@ -30,7 +30,7 @@ Partial Class Log
         Me.LogClose = New System.Windows.Forms.Button()
         Me.LogClear = New System.Windows.Forms.Button()
         Me.ButtonExport = New System.Windows.Forms.Button()
-        Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()
+        Me.LogExportDialog = New System.Windows.Forms.SaveFileDialog()
         CType(Me.DG, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -139,5 +139,5 @@ Partial Class Log
     Friend WithEvents LogClose As System.Windows.Forms.Button
     Friend WithEvents LogClear As System.Windows.Forms.Button
     Friend WithEvents ButtonExport As System.Windows.Forms.Button
-    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents LogExportDialog As System.Windows.Forms.SaveFileDialog
 End Class

@@ -208,14 +208,14 @@ Public Class Log
     End Sub
     Private Sub ButtonExport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonExport.Click
         Dim i As Integer
-        SaveFileDialog1.Title = "Please Select a File"
-        SaveFileDialog1.FileName = "log.txt"
-        SaveFileDialog1.Filter = "Text files (*.txt)|*.txt"
-        If SaveFileDialog1.ShowDialog() = vbOK Then
+        LogExportDialog.Title = "Please Select a File"
+        LogExportDialog.FileName = "log.txt"
+        LogExportDialog.Filter = "Text files (*.txt)|*.txt"
+        If LogExportDialog.ShowDialog() = vbOK Then
             ' FileMode.Create empties any existing file, so the append below starts from nothing.
-            Dim objReader As New FileStream(SaveFileDialog1.FileName, FileMode.Create, FileAccess.Write)
-            objReader.Close()
-            Dim sw As StreamWriter = File.AppendText(SaveFileDialog1.FileName)
+            Dim ExportFile As New FileStream(LogExportDialog.FileName, FileMode.Create, FileAccess.Write)
+            ExportFile.Close()
+            Dim sw As StreamWriter = File.AppendText(LogExportDialog.FileName)
             sw.WriteLine("{0,12}{1,14}{2,25}{3,25}{4,35}", "Date", "Time", "MachineName", "MachineAddress", "Status")
             For i = 0 To LogTable.Rows.Count - 1
                 LogTableRow = LogTable.Rows(i)

@@ -12,8 +12,8 @@ Partial Public Class Main
 
     ''' <summary>
     ''' Draws the selected host's latency history onto the screen panel, the web status bitmap, or
-    ''' both. The screen image goes to bmp2 and the web image to WebMonitorBMP. Both stay alive
-    ''' after this call, until the next call replaces and releases them.
+    ''' both. The screen image goes to GraphPanelBMP and the web image to WebMonitorBMP. Both stay
+    ''' alive after this call, until the next call replaces and releases them.
     ''' </summary>
     Private Sub DrawGraph()
 
@@ -194,7 +194,7 @@ Partial Public Class Main
                     Dim BrushColor As New SolidBrush(Color.Black)
                     GraphArea.FillRectangle(BrushColor, 0, 0, bmp.Width, bmp.Height)
 
-                    Dim PreviousPoint As Integer
+                    Dim SampleIndex As Integer
 
                     ' Bars come first and are drawn before anti-aliasing is switched on, so they
                     ' stay crisp. The line and average loops then draw over them.
@@ -206,9 +206,9 @@ Partial Public Class Main
                             ' Maps pixel column i to a sample index. Since bmp.Width >=
                             ' PeriodSamples, the index stays within 0..PeriodSamples - 1. For 120
                             ' samples over 300 columns, column 299 gives Int(119.6) = 119.
-                            PreviousPoint = Int(PeriodSamples / bmp.Width * i)
+                            SampleIndex = Int(PeriodSamples / bmp.Width * i)
 
-                            If PeriodCurr(PreviousPoint) = 999999 Then
+                            If PeriodCurr(SampleIndex) = 999999 Then
 
                                 ' Height / Max * Max equals Height, so c is 0 and an offline
                                 ' sample fills the whole column top to bottom.
@@ -224,7 +224,7 @@ Partial Public Class Main
                                     ' Scales the reading to the bitmap height. With Height 100,
                                     ' Max 250 and a reading of 50, c = 100 - 20 = 80, and the bar
                                     ' runs from y 100 up to y 80.
-                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodCurr(PreviousPoint))
+                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodCurr(SampleIndex))
 
                                     ' A zero reading would make both ends of the bar the same
                                     ' point. This keeps them one pixel apart so the gradient brush
@@ -282,12 +282,12 @@ Partial Public Class Main
 
                             ' i is a Double stepping by bmp.Width / PeriodSamples, one step per
                             ' sample; 300 / 120 gives 2.5 pixels. Point rounds i to a whole pixel.
-                            PreviousPoint = Int(PeriodSamples / bmp.Width * i)
+                            SampleIndex = Int(PeriodSamples / bmp.Width * i)
 
                             ' An offline sample draws a full-height offline stroke but leaves
                             ' LastY alone. The next segment then starts from the last real
                             ' reading's height.
-                            If PeriodCurr(PreviousPoint) = 999999 Then
+                            If PeriodCurr(SampleIndex) = 999999 Then
 
                                 Dim c As Integer = bmp.Height - (bmp.Height / Max * Max)
                                 Dim PointA As New Point(i, bmp.Height)
@@ -298,7 +298,7 @@ Partial Public Class Main
 
                                 Try
 
-                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodCurr(PreviousPoint))
+                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodCurr(SampleIndex))
 
                                     ' Each segment runs from the previous point one step to the
                                     ' right (at LastY) to this sample, so the line is built right
@@ -340,9 +340,9 @@ Partial Public Class Main
                         'Draw loop for machine moving average
                         For i As Double = bmp.Width - 1 To 0 Step -(bmp.Width / PeriodSamples)
 
-                            PreviousPoint = Int(PeriodSamples / bmp.Width * i)
+                            SampleIndex = Int(PeriodSamples / bmp.Width * i)
 
-                            If PeriodAvg(PreviousPoint) = 999999 Then
+                            If PeriodAvg(SampleIndex) = 999999 Then
 
                                 Dim c As Integer = bmp.Height - (bmp.Height / Max * Max)
                                 Dim PointA As New Point(i, bmp.Height)
@@ -353,7 +353,7 @@ Partial Public Class Main
 
                                 Try
 
-                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodAvg(PreviousPoint))
+                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodAvg(SampleIndex))
 
                                     Dim PointA As New Point(i + bmp.Width / PeriodSamples, LastY)
                                     Dim PointB As New Point(i, c + 1)
@@ -389,9 +389,9 @@ Partial Public Class Main
                         'Draw loop for deviation moving average
                         For i As Double = bmp.Width - 1 To 0 Step -(bmp.Width / PeriodSamples)
 
-                            PreviousPoint = Int(PeriodSamples / bmp.Width * i)
+                            SampleIndex = Int(PeriodSamples / bmp.Width * i)
 
-                            If PeriodAvgDev(PreviousPoint) = 999999 Then
+                            If PeriodAvgDev(SampleIndex) = 999999 Then
 
                                 Dim c As Integer = bmp.Height - (bmp.Height / Max * Max)
                                 Dim PointA As New Point(i, bmp.Height)
@@ -402,7 +402,7 @@ Partial Public Class Main
 
                                 Try
 
-                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodAvgDev(PreviousPoint))
+                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodAvgDev(SampleIndex))
 
                                     Dim PointA As New Point(i + bmp.Width / PeriodSamples, LastY)
                                     Dim PointB As New Point(i, c + 1)
@@ -425,18 +425,18 @@ Partial Public Class Main
 
                     End If
 
-                    ' Thresholds and text go onto bmp2 after the scale-down, so labels and
+                    ' Thresholds and text go onto GraphPanelBMP after the scale-down, so labels and
                     ' one-pixel lines are drawn at panel size rather than stretched with the
                     ' samples. The previous image is released first.
-                    If bmp2 IsNot Nothing Then bmp2.Dispose()
+                    If GraphPanelBMP IsNot Nothing Then GraphPanelBMP.Dispose()
                     If GraphPanel.Height > 0 And GraphPanel.Width > 0 Then
-                        bmp2 = New Bitmap(GraphPanel.Width, GraphPanel.Height)
+                        GraphPanelBMP = New Bitmap(GraphPanel.Width, GraphPanel.Height)
                     Else
-                        bmp2 = New Bitmap(1, 1)
+                        GraphPanelBMP = New Bitmap(1, 1)
                     End If
 
-                    Dim GraphArea2 As Graphics = Graphics.FromImage(bmp2)
-                    GraphArea2.DrawImage(bmp, 0, 0, bmp2.Width, bmp2.Height)
+                    Dim GraphArea2 As Graphics = Graphics.FromImage(GraphPanelBMP)
+                    GraphArea2.DrawImage(bmp, 0, 0, GraphPanelBMP.Width, GraphPanelBMP.Height)
 
                     If GraphLatencyLimits = True Then
 
@@ -489,15 +489,15 @@ Partial Public Class Main
 
                                         ' The threshold is scaled like a bar. With Height 100, Max
                                         ' 250 and a threshold of 200, y = 100 - 80 = 20.
-                                        Dim PointA As New Point(0, bmp2.Height - ((bmp2.Height / Max) * AlertRowView("Threshold")))
-                                        Dim PointB As New Point(bmp2.Width, bmp2.Height - ((bmp2.Height / Max) * AlertRowView("Threshold")))
+                                        Dim PointA As New Point(0, GraphPanelBMP.Height - ((GraphPanelBMP.Height / Max) * AlertRowView("Threshold")))
+                                        Dim PointB As New Point(GraphPanelBMP.Width, GraphPanelBMP.Height - ((GraphPanelBMP.Height / Max) * AlertRowView("Threshold")))
 
                                         GraphArea2.DrawLine(LineColor, PointA, PointB)
 
                                         ' Str puts a leading space before positive numbers, so the
                                         ' label reads " 200ms". It sits 13 px above the line and
                                         ' 50 px in from the right edge.
-                                        GraphArea2.DrawString(Str(AlertRowView("Threshold")) & "ms", New Font("Segoe UI", 8), LineColor.Brush, bmp2.Width - 50, bmp2.Height - ((bmp2.Height / Max) * AlertRowView("Threshold")) - 13)
+                                        GraphArea2.DrawString(Str(AlertRowView("Threshold")) & "ms", New Font("Segoe UI", 8), LineColor.Brush, GraphPanelBMP.Width - 50, GraphPanelBMP.Height - ((GraphPanelBMP.Height / Max) * AlertRowView("Threshold")) - 13)
 
                                     End If
 
@@ -518,12 +518,12 @@ Partial Public Class Main
 
                             LineColor.Color = GetColor("graphmachineaverageline")
 
-                            Dim PointA As New Point(0, bmp2.Height - ((bmp2.Height / Max) * AvgSum))
-                            Dim PointB As New Point(bmp2.Width, bmp2.Height - ((bmp2.Height / Max) * AvgSum))
+                            Dim PointA As New Point(0, GraphPanelBMP.Height - ((GraphPanelBMP.Height / Max) * AvgSum))
+                            Dim PointB As New Point(GraphPanelBMP.Width, GraphPanelBMP.Height - ((GraphPanelBMP.Height / Max) * AvgSum))
 
                             GraphArea2.DrawLine(LineColor, PointA, PointB)
 
-                            GraphArea2.DrawString("Avg" & Str(AvgSum) & "ms", New Font("Segoe UI", 8), LineColor.Brush, bmp2.Width - 60, bmp2.Height - ((bmp2.Height / Max) * AvgSum) - 13)
+                            GraphArea2.DrawString("Avg" & Str(AvgSum) & "ms", New Font("Segoe UI", 8), LineColor.Brush, GraphPanelBMP.Width - 60, GraphPanelBMP.Height - ((GraphPanelBMP.Height / Max) * AvgSum) - 13)
 
                         End If
 
@@ -537,12 +537,12 @@ Partial Public Class Main
 
                             LineColor.Color = GetColor("graphdeviationaverageline")
 
-                            Dim PointA As New Point(0, bmp2.Height - ((bmp2.Height / Max) * AvgDevSum))
-                            Dim PointB As New Point(bmp2.Width, bmp2.Height - ((bmp2.Height / Max) * AvgDevSum))
+                            Dim PointA As New Point(0, GraphPanelBMP.Height - ((GraphPanelBMP.Height / Max) * AvgDevSum))
+                            Dim PointB As New Point(GraphPanelBMP.Width, GraphPanelBMP.Height - ((GraphPanelBMP.Height / Max) * AvgDevSum))
 
                             GraphArea2.DrawLine(LineColor, PointA, PointB)
 
-                            GraphArea2.DrawString("DevAvg" & Str(AvgDevSum) & "ms", New Font("Segoe UI", 8), LineColor.Brush, bmp2.Width - 65, bmp2.Height - ((bmp2.Height / Max) * AvgDevSum) - 13)
+                            GraphArea2.DrawString("DevAvg" & Str(AvgDevSum) & "ms", New Font("Segoe UI", 8), LineColor.Brush, GraphPanelBMP.Width - 65, GraphPanelBMP.Height - ((GraphPanelBMP.Height / Max) * AvgDevSum) - 13)
 
                         End If
 
@@ -553,10 +553,10 @@ Partial Public Class Main
                     ' Top and bottom scale labels: Max at y 0, and "0ms" 13 px up from the bottom
                     ' so the 8 pt text stays inside the image.
                     GraphArea2.DrawString(Str(Max) & "ms", New Font("Segoe UI", 8), LineColor.Brush, 0, 0)
-                    GraphArea2.DrawString("0ms", New Font("Segoe UI", 8), LineColor.Brush, 0, bmp2.Height - 13)
+                    GraphArea2.DrawString("0ms", New Font("Segoe UI", 8), LineColor.Brush, 0, GraphPanelBMP.Height - 13)
 
-                    ' Invalidate only queues a repaint of the panel. bmp2 is kept for it, while bmp
-                    ' and both Graphics are no longer needed.
+                    ' Invalidate only queues a repaint of the panel. GraphPanelBMP is kept for it, while
+                    ' bmp and both Graphics are no longer needed.
                     GraphPanel.Invalidate()
 
                     GraphArea2.Dispose()
@@ -628,16 +628,16 @@ Partial Public Class Main
                     Dim BrushColor As New SolidBrush(Color.Black)
                     GraphArea.FillRectangle(BrushColor, 0, 0, bmp.Width, bmp.Height)
 
-                    Dim PreviousPoint As Integer
+                    Dim SampleIndex As Integer
 
                     'Draw loop for Bar graphs
                     For i As Integer = bmp.Width - 1 To 0 Step -1
 
                         ' Bars are drawn here whatever GraphType is. Only the line below checks
                         ' GraphType.
-                        PreviousPoint = Int(PeriodSamples / bmp.Width * i)
+                        SampleIndex = Int(PeriodSamples / bmp.Width * i)
 
-                        If PeriodCurr(PreviousPoint) = 999999 Then
+                        If PeriodCurr(SampleIndex) = 999999 Then
 
                             Dim c As Integer = bmp.Height - (bmp.Height / Max * Max)
                             Dim PointA As New Point(i, bmp.Height)
@@ -648,7 +648,7 @@ Partial Public Class Main
 
                             Try
 
-                                Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodCurr(PreviousPoint))
+                                Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodCurr(SampleIndex))
 
                                 If c = bmp.Height Then
                                     c = bmp.Height + 1
@@ -696,9 +696,9 @@ Partial Public Class Main
                         'Draw loop for Smoothed line graph
                         For i As Double = bmp.Width - 1 To 0 Step -(bmp.Width / PeriodSamples)
 
-                            PreviousPoint = Int(PeriodSamples / bmp.Width * i)
+                            SampleIndex = Int(PeriodSamples / bmp.Width * i)
 
-                            If PeriodCurr(PreviousPoint) = 999999 Then
+                            If PeriodCurr(SampleIndex) = 999999 Then
 
                                 Dim c As Integer = bmp.Height - (bmp.Height / Max * Max)
                                 Dim PointA As New Point(i, bmp.Height)
@@ -709,7 +709,7 @@ Partial Public Class Main
 
                                 Try
 
-                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodCurr(PreviousPoint))
+                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodCurr(SampleIndex))
 
                                     Dim PointA As New Point(i + bmp.Width / PeriodSamples, LastY)
                                     Dim PointB As New Point(i, c + 1)
@@ -743,9 +743,9 @@ Partial Public Class Main
                         'Draw loop for machine moving average
                         For i As Double = bmp.Width - 1 To 0 Step -(bmp.Width / PeriodSamples)
 
-                            PreviousPoint = Int(PeriodSamples / bmp.Width * i)
+                            SampleIndex = Int(PeriodSamples / bmp.Width * i)
 
-                            If PeriodAvg(PreviousPoint) = 999999 Then
+                            If PeriodAvg(SampleIndex) = 999999 Then
 
                                 Dim c As Integer = bmp.Height - (bmp.Height / Max * Max)
                                 Dim PointA As New Point(i, bmp.Height)
@@ -756,7 +756,7 @@ Partial Public Class Main
 
                                 Try
 
-                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodAvg(PreviousPoint))
+                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodAvg(SampleIndex))
 
                                     Dim PointA As New Point(i + bmp.Width / PeriodSamples, LastY)
                                     Dim PointB As New Point(i, c + 1)
@@ -790,9 +790,9 @@ Partial Public Class Main
                         'Draw loop for deviation moving average
                         For i As Double = bmp.Width - 1 To 0 Step -(bmp.Width / PeriodSamples)
 
-                            PreviousPoint = Int(PeriodSamples / bmp.Width * i)
+                            SampleIndex = Int(PeriodSamples / bmp.Width * i)
 
-                            If PeriodAvgDev(PreviousPoint) = 999999 Then
+                            If PeriodAvgDev(SampleIndex) = 999999 Then
 
                                 Dim c As Integer = bmp.Height - (bmp.Height / Max * Max)
                                 Dim PointA As New Point(i, bmp.Height)
@@ -803,7 +803,7 @@ Partial Public Class Main
 
                                 Try
 
-                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodAvgDev(PreviousPoint))
+                                    Dim c As Integer = bmp.Height - (bmp.Height / Max * PeriodAvgDev(SampleIndex))
 
                                     Dim PointA As New Point(i + bmp.Width / PeriodSamples, LastY)
                                     Dim PointB As New Point(i, c + 1)

@@ -191,10 +191,10 @@ Partial Public Class Main
 
     Public Function GetColor(ByVal ColorName As String)
         ' This function takes a color name as a string and returns the matching color object from the color table
-        Dim TempOrange, TempGreen, TempBlue As Integer
+        Dim TempRed, TempGreen, TempBlue As Integer
         Dim ColorRow As DataRow
 
-        TempOrange = 0
+        TempRed = 0
         TempGreen = 0
         TempBlue = 0
 
@@ -202,13 +202,13 @@ Partial Public Class Main
         ' component above 255 makes CByte throw.
         For Each ColorRow In ColorTable.Rows
             If ColorRow("Name") = ColorName Then
-                TempOrange = ColorRow("Red")
+                TempRed = ColorRow("Red")
                 TempGreen = ColorRow("Green")
                 TempBlue = ColorRow("Blue")
             End If
         Next
 
-        GetColor = Color.FromArgb(CByte(TempOrange), CByte(TempGreen), CByte(TempBlue))
+        GetColor = Color.FromArgb(CByte(TempRed), CByte(TempGreen), CByte(TempBlue))
 
     End Function
 
@@ -221,8 +221,8 @@ Partial Public Class Main
         ' Grows the form only when the client area exactly fits the grid (15 px per row + 1 +
         ' button), meaning no graph space yet. For example, with 4 rows and a 23 px button, 84
         ' matches and the height becomes 214.
-        If ((PingTable.Rows.Count * 15) + 1) + BtnSize.Height = ClientSize.Height And ShowGraph = True Then
-            Me.Height = ((PingTable.Rows.Count + 2) * 15) + 1 + BtnSize.Height + 100
+        If ((PingTable.Rows.Count * 15) + 1) + ButtonOptions.Height = ClientSize.Height And ShowGraph = True Then
+            Me.Height = ((PingTable.Rows.Count + 2) * 15) + 1 + ButtonOptions.Height + 100
         End If
         DrawGraph()
     End Sub
@@ -232,7 +232,7 @@ Partial Public Class Main
             If DG.CurrentRow.Index > 0 And ShowGraph = True Then
                 Try
                     ' If drawing fails, the panel is left unpainted.
-                    e.Graphics.DrawImage(bmp2, New Point(0, 0))
+                    e.Graphics.DrawImage(GraphPanelBMP, New Point(0, 0))
                 Catch ex As Exception
                 End Try
 

@@ -537,8 +537,8 @@ Partial Public Class Main
             ' above the buttons, the grid takes all the remaining height and the graph panel's
             ' height works out to zero. The scroll bar width is then taken off so the columns
             ' don't run under it.
-            If ((PingTable.Rows.Count * 15) + 1 + BtnSize.Height) > ClientSize.Height Then
-                DG.Height = ClientSize.Height - BtnSize.Height
+            If ((PingTable.Rows.Count * 15) + 1 + ButtonOptions.Height) > ClientSize.Height Then
+                DG.Height = ClientSize.Height - ButtonOptions.Height
                 defaultWidth = DG.Width - SystemInformation.VerticalScrollBarWidth
             Else
                 DG.Height = (PingTable.Rows.Count * 15) + 1
@@ -573,18 +573,18 @@ Partial Public Class Main
             DG.Columns(0).Width = DG.Columns(0).Width - (newWidth - defaultWidth + 1)
             GraphPanel.Width = ClientSize.Width
             GraphPanel.Location = New Point(0, DG.Height)
-            GraphPanel.Height = ClientSize.Height - (DG.Height + BtnSize.Height)
+            GraphPanel.Height = ClientSize.Height - (DG.Height + ButtonOptions.Height)
             ' Each button gets a quarter of the client width, rounded. The remove button is placed
             ' from the right edge so rounding never leaves a gap there. At width 643 each button
             ' is 161 wide and the remove button starts at 482.
-            BtnSize.Width = ClientSize.Width / 4
+            ButtonOptions.Width = ClientSize.Width / 4
             ButtonAdd.Width = ClientSize.Width / 4
             ButtonEdit.Width = ClientSize.Width / 4
             ButtonRemove.Width = ClientSize.Width / 4
-            BtnSize.Location = New Point(0, ClientSize.Height - BtnSize.Height)
-            ButtonAdd.Location = New Point(ClientSize.Width / 4, ClientSize.Height - BtnSize.Height)
-            ButtonEdit.Location = New Point(ClientSize.Width / 4 * 2, ClientSize.Height - BtnSize.Height)
-            ButtonRemove.Location = New Point(ClientSize.Width - ButtonRemove.Size.Width, ClientSize.Height - BtnSize.Height)
+            ButtonOptions.Location = New Point(0, ClientSize.Height - ButtonOptions.Height)
+            ButtonAdd.Location = New Point(ClientSize.Width / 4, ClientSize.Height - ButtonOptions.Height)
+            ButtonEdit.Location = New Point(ClientSize.Width / 4 * 2, ClientSize.Height - ButtonOptions.Height)
+            ButtonRemove.Location = New Point(ClientSize.Width - ButtonRemove.Size.Width, ClientSize.Height - ButtonOptions.Height)
         End If
     End Sub
 

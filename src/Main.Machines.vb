@@ -168,7 +168,7 @@ Partial Public Class Main
         ' Window chrome height, e.g. Height 300 and ClientSize.Height 261 give 39. The form then
         ' fits the grid plus the button.
         Dim PadHeight As Integer = Me.Height - Me.ClientSize.Height
-        Me.Height = DG.Height + PadHeight + BtnSize.Height
+        Me.Height = DG.Height + PadHeight + ButtonOptions.Height
 
         ' Starts at 1 to skip the header row. Each thread pings its host once. It finds its array
         ' slot by parsing its own name.
@@ -371,7 +371,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub BtnOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnSize.Click
+    Private Sub ButtonOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonOptions.Click
         Options.ShowDialog()
     End Sub
 

@@ -22,7 +22,7 @@ Partial Public Class Main
         Dim DeviationCount, DeviationBaseline, DeviationFilteredCount, AverageDeviation As Integer
         Dim AvgLatency, LatencySum, ReplyCount, MinLatency, MaxLatency, LostCount, SampleCount As Integer
         Dim LossPercent As Double
-        Dim ScreenStr, ScreenBackColor, ScreenGrayColor, ScreenBlackColor, ScreenTextColor As String
+        Dim WebMonitorStr, WebBackColor, WebHeaderColor, WebGridColor, WebTextColor As String
         Dim OfflineSync() As Boolean
         Dim LatencyVisualCount, LatencyTrippedCount, LossVisualCount, LossTrippedCount, KeptSamples, RoundTrip As Integer
         Dim OfflineVisual, OfflineFlag As Boolean
@@ -50,7 +50,7 @@ Partial Public Class Main
         End If
 
         'Initialize the web monitor string
-        ScreenStr = ""
+        WebMonitorStr = ""
 
         'Check for license Updates
         If DateAdd(DateInterval.Second, UpdateCheckInterval, UpdateCheckLast) - Now < TimeSpan.Zero Then
@@ -68,76 +68,76 @@ Partial Public Class Main
         End If
 
         ' Start off the web monitor string
-        ScreenStr &= "<META HTTP-EQUIV=" & ControlChars.Quote & "refresh" & ControlChars.Quote & " CONTENT=" & ControlChars.Quote & Str(WebMonitorPageInterval) & ControlChars.Quote & ">"
+        WebMonitorStr &= "<META HTTP-EQUIV=" & ControlChars.Quote & "refresh" & ControlChars.Quote & " CONTENT=" & ControlChars.Quote & Str(WebMonitorPageInterval) & ControlChars.Quote & ">"
         'Setup Document for Mobile Devices
-        ScreenStr &= "<meta name=" & ControlChars.Quote & "viewport" & ControlChars.Quote & " content=" & ControlChars.Quote & "width=device-width; initial-scale=1.0; maximum-scale=1.0;" & ControlChars.Quote & ">"
-        ScreenStr &= "<META HTTP-EQUIV=" & ControlChars.Quote & "CACHE-CONTROL" & ControlChars.Quote & " CONTENT=" & ControlChars.Quote & "NO-CACHE" & ControlChars.Quote & ">"
-        ScreenStr &= "<head>" & cr
-        ScreenStr &= "<style type=" & ControlChars.Quote & "text/css" & ControlChars.Quote & ">" & cr
-        ScreenStr &= "<!--" & cr
-        ScreenStr &= "body {background-color:black;color:white;font-family:" & ControlChars.Quote & "Segoe UI" & ControlChars.Quote & ",Arial,Helvetica;font-size:10px}" & cr
-        ScreenStr &= "-->" & cr
-        ScreenStr &= "</style>" & cr
-        ScreenStr &= "</head>" & cr
-        ScreenStr &= "<span style=" & ControlChars.Quote & "font-size:14px;font-weight:bold" & ControlChars.Quote & ">" & WebFormName & "</span>"
+        WebMonitorStr &= "<meta name=" & ControlChars.Quote & "viewport" & ControlChars.Quote & " content=" & ControlChars.Quote & "width=device-width; initial-scale=1.0; maximum-scale=1.0;" & ControlChars.Quote & ">"
+        WebMonitorStr &= "<META HTTP-EQUIV=" & ControlChars.Quote & "CACHE-CONTROL" & ControlChars.Quote & " CONTENT=" & ControlChars.Quote & "NO-CACHE" & ControlChars.Quote & ">"
+        WebMonitorStr &= "<head>" & cr
+        WebMonitorStr &= "<style type=" & ControlChars.Quote & "text/css" & ControlChars.Quote & ">" & cr
+        WebMonitorStr &= "<!--" & cr
+        WebMonitorStr &= "body {background-color:black;color:white;font-family:" & ControlChars.Quote & "Segoe UI" & ControlChars.Quote & ",Arial,Helvetica;font-size:10px}" & cr
+        WebMonitorStr &= "-->" & cr
+        WebMonitorStr &= "</style>" & cr
+        WebMonitorStr &= "</head>" & cr
+        WebMonitorStr &= "<span style=" & ControlChars.Quote & "font-size:14px;font-weight:bold" & ControlChars.Quote & ">" & WebFormName & "</span>"
 
         If deviationMode = True Then
-            ScreenTextColor = "rgb(" & Str(Color.Fuchsia.R) & "," & Str(Color.Fuchsia.G) & "," & Str(Color.Fuchsia.B) & ")"
-            ScreenStr &= "<span style=" & ControlChars.Quote & "font-size:14px;color:" & ScreenTextColor & ControlChars.Quote & ">" & " - Deviation Mode</span>"
+            WebTextColor = "rgb(" & Str(Color.Fuchsia.R) & "," & Str(Color.Fuchsia.G) & "," & Str(Color.Fuchsia.B) & ")"
+            WebMonitorStr &= "<span style=" & ControlChars.Quote & "font-size:14px;color:" & WebTextColor & ControlChars.Quote & ">" & " - Deviation Mode</span>"
 
         End If
 
         If updateAvailable = True Then
-            ScreenTextColor = "rgb(" & Str(Color.Yellow.R) & "," & Str(Color.Yellow.G) & "," & Str(Color.Yellow.B) & ")"
-            ScreenStr &= "<span style=" & ControlChars.Quote & "font-size:14px;color:" & ScreenTextColor & ControlChars.Quote & ">" & " - Update Available</span>"
+            WebTextColor = "rgb(" & Str(Color.Yellow.R) & "," & Str(Color.Yellow.G) & "," & Str(Color.Yellow.B) & ")"
+            WebMonitorStr &= "<span style=" & ControlChars.Quote & "font-size:14px;color:" & WebTextColor & ControlChars.Quote & ">" & " - Update Available</span>"
 
         End If
 
 
-        ScreenStr &= "<br>"
+        WebMonitorStr &= "<br>"
 
         'Start new table from the last row inserted and set up headers
-        ScreenBackColor = "rgb(" & Str(GetColor("normalrow").r) & "," & Str(GetColor("normalrow").g) & "," & Str(GetColor("normalrow").b) & ")"
-        ScreenGrayColor = "rgb(" & Str(GetColor("header").r) & "," & Str(GetColor("header").g) & "," & Str(GetColor("header").b) & ")"
-        ScreenBlackColor = "rgb(" & Str(GetColor("grid").r) & "," & Str(GetColor("grid").g) & "," & Str(GetColor("grid").b) & ")"
-        ScreenStr &= "<table bordercolor = " & ControlChars.Quote & "#323232" & ControlChars.Quote & "  Border =0 CELLSPACING=1 CELLPADDING=1 style=" & ControlChars.Quote & "table-layout:fixed;font-family:'Segoe UI',Arial,Helvetica;font-size:11px;background-color:" & ScreenBlackColor & ControlChars.Quote & ">" & cr
-        ScreenStr &= "<tr style=" & ControlChars.Quote & "color:" & ScreenGrayColor & ";background-color:" & ScreenBackColor & ControlChars.Quote & ">" & cr
+        WebBackColor = "rgb(" & Str(GetColor("normalrow").r) & "," & Str(GetColor("normalrow").g) & "," & Str(GetColor("normalrow").b) & ")"
+        WebHeaderColor = "rgb(" & Str(GetColor("header").r) & "," & Str(GetColor("header").g) & "," & Str(GetColor("header").b) & ")"
+        WebGridColor = "rgb(" & Str(GetColor("grid").r) & "," & Str(GetColor("grid").g) & "," & Str(GetColor("grid").b) & ")"
+        WebMonitorStr &= "<table bordercolor = " & ControlChars.Quote & "#323232" & ControlChars.Quote & "  Border =0 CELLSPACING=1 CELLPADDING=1 style=" & ControlChars.Quote & "table-layout:fixed;font-family:'Segoe UI',Arial,Helvetica;font-size:11px;background-color:" & WebGridColor & ControlChars.Quote & ">" & cr
+        WebMonitorStr &= "<tr style=" & ControlChars.Quote & "color:" & WebHeaderColor & ";background-color:" & WebBackColor & ControlChars.Quote & ">" & cr
 
         ' WebMonitorColumns 0 to 9 pick the same columns here and in each data row below, so the
         ' two lists must stay in the same order.
         If WebMonitorColumns(0) = True Then
-            ScreenStr &= "<td width=120 align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">Name</td>" & cr
+            WebMonitorStr &= "<td width=120 align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">Name</td>" & cr
         End If
         If WebMonitorColumns(1) = True Then
-            ScreenStr &= "<td width=120 align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">Address</td>" & cr
+            WebMonitorStr &= "<td width=120 align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">Address</td>" & cr
         End If
         If WebMonitorColumns(2) = True Then
-            ScreenStr &= "<td width=100 align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">IP</td>" & cr
+            WebMonitorStr &= "<td width=100 align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">IP</td>" & cr
         End If
         If WebMonitorColumns(3) = True Then
-            ScreenStr &= "<td width=77 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Curr</td>" & cr
+            WebMonitorStr &= "<td width=77 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Curr</td>" & cr
         End If
         If WebMonitorColumns(4) = True Then
-            ScreenStr &= "<td width=49 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Avg</td>" & cr
+            WebMonitorStr &= "<td width=49 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Avg</td>" & cr
         End If
         If WebMonitorColumns(5) = True Then
-            ScreenStr &= "<td width=49 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Min</td>" & cr
+            WebMonitorStr &= "<td width=49 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Min</td>" & cr
         End If
         If WebMonitorColumns(6) = True Then
-            ScreenStr &= "<td width=49 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Max</td>" & cr
+            WebMonitorStr &= "<td width=49 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Max</td>" & cr
         End If
         If WebMonitorColumns(7) = True Then
-            ScreenStr &= "<td width=59 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Sent</td>" & cr
+            WebMonitorStr &= "<td width=59 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Sent</td>" & cr
         End If
         If WebMonitorColumns(8) = True Then
-            ScreenStr &= "<td width=59 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Reply</td>" & cr
+            WebMonitorStr &= "<td width=59 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Reply</td>" & cr
         End If
         If WebMonitorColumns(9) = True Then
-            ScreenStr &= "<td width=59 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Lost %</td>" & cr
+            WebMonitorStr &= "<td width=59 align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">Lost %</td>" & cr
         End If
 
 
-        ScreenStr &= "</tr>" & cr
+        WebMonitorStr &= "</tr>" & cr
 
         'Increment the total number of pings tried
         TotalPings += 1
@@ -753,37 +753,37 @@ Partial Public Class Main
                 If OfflineVisual = True Then
                     DG.Rows(RowIndex).DefaultCellStyle.ForeColor = GetColor("offlinetext")
                     DG.Rows(RowIndex).DefaultCellStyle.BackColor = GetColor("offlinerow")
-                    ScreenBackColor = "rgb(" & Str(GetColor("offlinerow").r) & "," & Str(GetColor("offlinerow").g) & "," & Str(GetColor("offlinerow").b) & ")"
-                    ScreenTextColor = "rgb(" & Str(GetColor("offlinetext").r) & "," & Str(GetColor("offlinetext").g) & "," & Str(GetColor("offlinetext").b) & ")"
+                    WebBackColor = "rgb(" & Str(GetColor("offlinerow").r) & "," & Str(GetColor("offlinerow").g) & "," & Str(GetColor("offlinerow").b) & ")"
+                    WebTextColor = "rgb(" & Str(GetColor("offlinetext").r) & "," & Str(GetColor("offlinetext").g) & "," & Str(GetColor("offlinetext").b) & ")"
                 Else
                     If LatencyTrippedCount > 0 And LossTrippedCount > 0 Then
                         DG.Rows(RowIndex).DefaultCellStyle.ForeColor = Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount), 3, 2)
                         DG.Rows(RowIndex).DefaultCellStyle.BackColor = Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount), 3, 2)
-                        ScreenBackColor = "rgb(" & Str(Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount), 3, 2).r) & "," & Str(Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount), 3, 2).g) & "," & Str(Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount), 3, 2).b) & ")"
-                        ScreenTextColor = "rgb(" & Str(Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount), 3, 2).r) & "," & Str(Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount), 3, 2).g) & "," & Str(Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount), 3, 2).b) & ")"
+                        WebBackColor = "rgb(" & Str(Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount), 3, 2).r) & "," & Str(Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount), 3, 2).g) & "," & Str(Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount), 3, 2).b) & ")"
+                        WebTextColor = "rgb(" & Str(Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount), 3, 2).r) & "," & Str(Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount), 3, 2).g) & "," & Str(Me.GetGradientColor(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount), Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount), 3, 2).b) & ")"
                     Else
                         If LatencyTrippedCount > 0 Then
                             DG.Rows(RowIndex).DefaultCellStyle.ForeColor = Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount)
                             DG.Rows(RowIndex).DefaultCellStyle.BackColor = Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount)
-                            ScreenBackColor = "rgb(" & Str(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount).r) & "," & Str(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount).g) & "," & Str(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount).b) & ")"
-                            ScreenTextColor = "rgb(" & Str(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount).r) & "," & Str(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount).g) & "," & Str(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount).b) & ")"
+                            WebBackColor = "rgb(" & Str(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount).r) & "," & Str(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount).g) & "," & Str(Me.GetGradientColor(GetColor("latency1row"), GetColor("latency2row"), LatencyVisualCount, LatencyTrippedCount).b) & ")"
+                            WebTextColor = "rgb(" & Str(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount).r) & "," & Str(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount).g) & "," & Str(Me.GetGradientColor(GetColor("latency1text"), GetColor("latency2text"), LatencyVisualCount, LatencyTrippedCount).b) & ")"
                         Else
                             If LossTrippedCount > 0 Then
                                 DG.Rows(RowIndex).DefaultCellStyle.ForeColor = Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount)
                                 DG.Rows(RowIndex).DefaultCellStyle.BackColor = Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount)
-                                ScreenBackColor = "rgb(" & Str(Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount).r) & "," & Str(Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount).g) & "," & Str(Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount).b) & ")"
-                                ScreenTextColor = "rgb(" & Str(Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount).r) & "," & Str(Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount).g) & "," & Str(Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount).b) & ")"
+                                WebBackColor = "rgb(" & Str(Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount).r) & "," & Str(Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount).g) & "," & Str(Me.GetGradientColor(GetColor("loss1row"), GetColor("loss2row"), LossVisualCount, LossTrippedCount).b) & ")"
+                                WebTextColor = "rgb(" & Str(Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount).r) & "," & Str(Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount).g) & "," & Str(Me.GetGradientColor(GetColor("loss1text"), GetColor("loss2text"), LossVisualCount, LossTrippedCount).b) & ")"
                             Else
                                 If PingTableRow("Name") <> "Primary Heartbeat" And PingTableRow("Name") <> "Secondary Heartbeat" Then
                                     DG.Rows(RowIndex).DefaultCellStyle.ForeColor = GetColor("normaltext")
                                     DG.Rows(RowIndex).DefaultCellStyle.BackColor = GetColor("normalrow")
-                                    ScreenBackColor = "rgb(" & Str(GetColor("normalrow").r) & "," & Str(GetColor("normalrow").g) & "," & Str(GetColor("normalrow").b) & ")"
-                                    ScreenTextColor = "rgb(" & Str(GetColor("normaltext").r) & "," & Str(GetColor("normaltext").g) & "," & Str(GetColor("normaltext").b) & ")"
+                                    WebBackColor = "rgb(" & Str(GetColor("normalrow").r) & "," & Str(GetColor("normalrow").g) & "," & Str(GetColor("normalrow").b) & ")"
+                                    WebTextColor = "rgb(" & Str(GetColor("normaltext").r) & "," & Str(GetColor("normaltext").g) & "," & Str(GetColor("normaltext").b) & ")"
                                 Else
                                     DG.Rows(RowIndex).DefaultCellStyle.ForeColor = GetColor("heartbeattext")
                                     DG.Rows(RowIndex).DefaultCellStyle.BackColor = GetColor("heartbeatrow")
-                                    ScreenBackColor = "rgb(" & Str(GetColor("heartbeatrow").r) & "," & Str(GetColor("heartbeatrow").g) & "," & Str(GetColor("heartbeatrow").b) & ")"
-                                    ScreenTextColor = "rgb(" & Str(GetColor("heartbeattext").r) & "," & Str(GetColor("heartbeattext").g) & "," & Str(GetColor("heartbeattext").b) & ")"
+                                    WebBackColor = "rgb(" & Str(GetColor("heartbeatrow").r) & "," & Str(GetColor("heartbeatrow").g) & "," & Str(GetColor("heartbeatrow").b) & ")"
+                                    WebTextColor = "rgb(" & Str(GetColor("heartbeattext").r) & "," & Str(GetColor("heartbeattext").g) & "," & Str(GetColor("heartbeattext").b) & ")"
                                 End If
                             End If
                         End If
@@ -795,13 +795,13 @@ Partial Public Class Main
                 If PingTableRow("Name") <> "Primary Heartbeat" And PingTableRow("Name") <> "Secondary Heartbeat" Then
                     DG.Rows(RowIndex).DefaultCellStyle.ForeColor = GetColor("heartbeatofflineglobaltext")
                     DG.Rows(RowIndex).DefaultCellStyle.BackColor = GetColor("heartbeatofflineglobalrow")
-                    ScreenBackColor = "rgb(" & Str(GetColor("heartbeatofflineglobalrow").r) & "," & Str(GetColor("heartbeatofflineglobalrow").g) & "," & Str(GetColor("heartbeatofflineglobalrow").b) & ")"
-                    ScreenTextColor = "rgb(" & Str(GetColor("heartbeatofflineglobaltext").r) & "," & Str(GetColor("heartbeatofflineglobaltext").g) & "," & Str(GetColor("heartbeatofflineglobaltext").b) & ")"
+                    WebBackColor = "rgb(" & Str(GetColor("heartbeatofflineglobalrow").r) & "," & Str(GetColor("heartbeatofflineglobalrow").g) & "," & Str(GetColor("heartbeatofflineglobalrow").b) & ")"
+                    WebTextColor = "rgb(" & Str(GetColor("heartbeatofflineglobaltext").r) & "," & Str(GetColor("heartbeatofflineglobaltext").g) & "," & Str(GetColor("heartbeatofflineglobaltext").b) & ")"
                 Else
                     DG.Rows(RowIndex).DefaultCellStyle.ForeColor = GetColor("offlinetext")
                     DG.Rows(RowIndex).DefaultCellStyle.BackColor = GetColor("offlinerow")
-                    ScreenBackColor = "rgb(" & Str(GetColor("offlinerow").r) & "," & Str(GetColor("offlinerow").g) & "," & Str(GetColor("offlinerow").b) & ")"
-                    ScreenTextColor = "rgb(" & Str(GetColor("offlinetext").r) & "," & Str(GetColor("offlinetext").g) & "," & Str(GetColor("offlinetext").b) & ")"
+                    WebBackColor = "rgb(" & Str(GetColor("offlinerow").r) & "," & Str(GetColor("offlinerow").g) & "," & Str(GetColor("offlinerow").b) & ")"
+                    WebTextColor = "rgb(" & Str(GetColor("offlinetext").r) & "," & Str(GetColor("offlinetext").g) & "," & Str(GetColor("offlinetext").b) & ")"
                 End If
             End If
 
@@ -812,120 +812,120 @@ Partial Public Class Main
             DG.Rows(0).DefaultCellStyle.ForeColor = GetColor("header")
 
             'Setup the HTML Row Formatting
-            ScreenStr = ScreenStr & "<tr style=" & ControlChars.Quote & "color:" & ScreenTextColor & ";background-color:" & ScreenBackColor & ControlChars.Quote & ">" & cr
+            WebMonitorStr = WebMonitorStr & "<tr style=" & ControlChars.Quote & "color:" & WebTextColor & ";background-color:" & WebBackColor & ControlChars.Quote & ">" & cr
 
             'Setup the HTML data elements
             If WebMonitorColumns(0) = True Then
-                ScreenStr += "<td align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">" & PingTableRow("Name") & "</td>" & cr
+                WebMonitorStr += "<td align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">" & PingTableRow("Name") & "</td>" & cr
             End If
 
             If WebMonitorColumns(1) = True Then
-                ScreenStr += "<td align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">" & PingTableRow("Address") & "</td>" & cr
+                WebMonitorStr += "<td align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">" & PingTableRow("Address") & "</td>" & cr
             End If
 
             If WebMonitorColumns(2) = True Then
-                ScreenStr += "<td align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">" & PingTableRow("IP") & "</td>" & cr
+                WebMonitorStr += "<td align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">" & PingTableRow("IP") & "</td>" & cr
             End If
 
             If WebMonitorColumns(3) = True Then
-                ScreenStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Curr") & "</td>" & cr
+                WebMonitorStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Curr") & "</td>" & cr
             End If
 
             If WebMonitorColumns(4) = True Then
-                ScreenStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Avg") & "</td>" & cr
+                WebMonitorStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Avg") & "</td>" & cr
             End If
 
             If WebMonitorColumns(5) = True Then
-                ScreenStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Min") & "</td>" & cr
+                WebMonitorStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Min") & "</td>" & cr
             End If
 
             If WebMonitorColumns(6) = True Then
-                ScreenStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Max") & "</td>" & cr
+                WebMonitorStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Max") & "</td>" & cr
             End If
 
             If WebMonitorColumns(7) = True Then
-                ScreenStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Sent") & "</td>" & cr
+                WebMonitorStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Sent") & "</td>" & cr
             End If
 
             If WebMonitorColumns(8) = True Then
-                ScreenStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Reply") & "</td>" & cr
+                WebMonitorStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Reply") & "</td>" & cr
             End If
 
             If WebMonitorColumns(9) = True Then
-                ScreenStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Lost") & "</td>" & cr
+                WebMonitorStr += "<td align=" & ControlChars.Quote & "right" & ControlChars.Quote & ">" & PingTableRow("Lost") & "</td>" & cr
             End If
 
 
             'Finish web status monitor row
-            ScreenStr = ScreenStr & "</tr>" & cr
+            WebMonitorStr = WebMonitorStr & "</tr>" & cr
 
 
         Next
 
         If WebMonitorGraph = True Then
 
-            ScreenBackColor = "rgb(" & Str(GetColor("normalrow").r) & "," & Str(GetColor("normalrow").g) & "," & Str(GetColor("normalrow").b) & ")"
+            WebBackColor = "rgb(" & Str(GetColor("normalrow").r) & "," & Str(GetColor("normalrow").g) & "," & Str(GetColor("normalrow").b) & ")"
 
-            ScreenStr = ScreenStr & "<tr style=" & ControlChars.Quote & "background-color:" & ScreenBackColor & ControlChars.Quote & ">"
+            WebMonitorStr = WebMonitorStr & "<tr style=" & ControlChars.Quote & "background-color:" & WebBackColor & ControlChars.Quote & ">"
             ' The colspan comes from WebMonitorColumnCount, which has to equal the number of
             ' enabled columns for the graph to span the table.
-            ScreenStr = ScreenStr & "<td colspan=" & Str(WebMonitorColumnCount) & ">" & "<img border=0 src=" & ControlChars.Quote & WebMonitorFileName & ControlChars.Quote & "width=" & ControlChars.Quote & "100%" & ControlChars.Quote & "></td></tr>" & cr
+            WebMonitorStr = WebMonitorStr & "<td colspan=" & Str(WebMonitorColumnCount) & ">" & "<img border=0 src=" & ControlChars.Quote & WebMonitorFileName & ControlChars.Quote & "width=" & ControlChars.Quote & "100%" & ControlChars.Quote & "></td></tr>" & cr
 
         End If
 
         'Setup the web monitor system information and features
-        ScreenStr &= "</table><br>" & cr
-        ScreenStr &= "<table bordercolor = " & ControlChars.Quote & "#323232" & ControlChars.Quote & "  Border =0 CELLSPACING=1 CELLPADDING=0 style=" & ControlChars.Quote & "font-family:'Segoe UI',Arial,Helvetica;font-size:11px;background-color:black" & ControlChars.Quote & ">" & cr
+        WebMonitorStr &= "</table><br>" & cr
+        WebMonitorStr &= "<table bordercolor = " & ControlChars.Quote & "#323232" & ControlChars.Quote & "  Border =0 CELLSPACING=1 CELLPADDING=0 style=" & ControlChars.Quote & "font-family:'Segoe UI',Arial,Helvetica;font-size:11px;background-color:black" & ControlChars.Quote & ">" & cr
 
         'Setup timing info
-        ScreenStr &= "<tr style=" & ControlChars.Quote & "color:white;background-color:black" & ControlChars.Quote & ">" & cr
-        ScreenStr &= "<td width=90 align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">Last updated:</td>" & cr
+        WebMonitorStr &= "<tr style=" & ControlChars.Quote & "color:white;background-color:black" & ControlChars.Quote & ">" & cr
+        WebMonitorStr &= "<td width=90 align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">Last updated:</td>" & cr
         ' The invariant culture keeps the timestamp format the same on any system locale.
-        ScreenStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & " width=150 align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">" & Now().ToString("yyyy.MM.dd h:mm:ss tt", CultureInfo.InvariantCulture) & "</td><td width=115 align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">Ping Interval:</td>" & cr
-        ScreenStr &= "<td width=150 align=" & ControlChars.Quote & "left" & ControlChars.Quote & "style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & Str(PingInterval) & " ms</td>" & cr
-        ScreenStr &= "</tr>" & cr
+        WebMonitorStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & " width=150 align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">" & Now().ToString("yyyy.MM.dd h:mm:ss tt", CultureInfo.InvariantCulture) & "</td><td width=115 align=" & ControlChars.Quote & "left" & ControlChars.Quote & ">Ping Interval:</td>" & cr
+        WebMonitorStr &= "<td width=150 align=" & ControlChars.Quote & "left" & ControlChars.Quote & "style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & Str(PingInterval) & " ms</td>" & cr
+        WebMonitorStr &= "</tr>" & cr
 
 
-        ScreenStr &= "<tr style=" & ControlChars.Quote & "color:white;background-color:black" & ControlChars.Quote & ">" & cr
-        ScreenStr &= "<td>Total Uptime:</td>" & cr
-        ScreenStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & Str(Uptime.Days) & "days:" & Str(Uptime.Hours) & "hrs:" & Str(Uptime.Minutes) & "min:" & Str(Uptime.Seconds) & "sec</td><td>Averaging Period:</td>" & cr
-        ScreenStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & Str(AvgSamplesMax) & " seconds</td>" & cr
-        ScreenStr &= "</tr>" & cr
+        WebMonitorStr &= "<tr style=" & ControlChars.Quote & "color:white;background-color:black" & ControlChars.Quote & ">" & cr
+        WebMonitorStr &= "<td>Total Uptime:</td>" & cr
+        WebMonitorStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & Str(Uptime.Days) & "days:" & Str(Uptime.Hours) & "hrs:" & Str(Uptime.Minutes) & "min:" & Str(Uptime.Seconds) & "sec</td><td>Averaging Period:</td>" & cr
+        WebMonitorStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & Str(AvgSamplesMax) & " seconds</td>" & cr
+        WebMonitorStr &= "</tr>" & cr
 
 
-        ScreenStr &= "<tr style=" & ControlChars.Quote & "color:white;background-color:black" & ControlChars.Quote & ">" & cr
-        ScreenStr &= "<td>Total Pings Sent:</td>" & cr
-        ScreenStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & Str(TotalPings) & "</td><td>Web Refresh Interval:</td>" & cr
-        ScreenStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & Str(WebMonitorPageInterval) & " seconds</td>" & cr
-        ScreenStr &= "</tr>" & cr
+        WebMonitorStr &= "<tr style=" & ControlChars.Quote & "color:white;background-color:black" & ControlChars.Quote & ">" & cr
+        WebMonitorStr &= "<td>Total Pings Sent:</td>" & cr
+        WebMonitorStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & Str(TotalPings) & "</td><td>Web Refresh Interval:</td>" & cr
+        WebMonitorStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & Str(WebMonitorPageInterval) & " seconds</td>" & cr
+        WebMonitorStr &= "</tr>" & cr
 
-        ScreenStr &= "<tr style=" & ControlChars.Quote & "color:white;background-color:black" & ControlChars.Quote & ">" & cr
-        ScreenStr &= "<td>Host Name:</td>" & cr
-        ScreenStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & System.Environment.MachineName & "</td>" & cr
+        WebMonitorStr &= "<tr style=" & ControlChars.Quote & "color:white;background-color:black" & ControlChars.Quote & ">" & cr
+        WebMonitorStr &= "<td>Host Name:</td>" & cr
+        WebMonitorStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & System.Environment.MachineName & "</td>" & cr
 
 
         'Insert the graph information field into web monitor if it is selected
         If DG.CurrentRow.Index > 0 And WebMonitorGraph = True Then
             PingTableRow = PingTable.Rows(DG.CurrentRow.Index)
-            ScreenStr &= "<td>Graph Focus:</td>" & cr
-            ScreenStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & PingTableRow("Name") & "</td>" & cr
-            ScreenStr &= "</tr>" & cr
+            WebMonitorStr &= "<td>Graph Focus:</td>" & cr
+            WebMonitorStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & PingTableRow("Name") & "</td>" & cr
+            WebMonitorStr &= "</tr>" & cr
         Else
-            ScreenStr &= "</tr>"
+            WebMonitorStr &= "</tr>"
         End If
 
         Dim LicenseRemaining As TimeSpan = LicenseDateLimit - Now()
         ' An unset Date has year 1, which is taken here as no expiry.
         If LicenseDateLimit.Year = 1 Then
-            ScreenStr &= "<tr style=" & ControlChars.Quote & "color:white;background-color:black" & ControlChars.Quote & ">" & cr
-            ScreenStr &= "<td>License Expires:</td>" & cr
-            ScreenStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">Never</td></tr>" & cr
+            WebMonitorStr &= "<tr style=" & ControlChars.Quote & "color:white;background-color:black" & ControlChars.Quote & ">" & cr
+            WebMonitorStr &= "<td>License Expires:</td>" & cr
+            WebMonitorStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">Never</td></tr>" & cr
         Else
-            ScreenStr &= "<tr style=" & ControlChars.Quote & "color:white;background-color:black" & ControlChars.Quote & ">" & cr
-            ScreenStr &= "<td>License Expires:</td>" & cr
-            ScreenStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & Str(LicenseRemaining.Days) & "days:" & Str(LicenseRemaining.Hours) & "hrs:" & Str(LicenseRemaining.Minutes) & "min:" & Str(LicenseRemaining.Seconds) & "sec</td></tr>" & cr
+            WebMonitorStr &= "<tr style=" & ControlChars.Quote & "color:white;background-color:black" & ControlChars.Quote & ">" & cr
+            WebMonitorStr &= "<td>License Expires:</td>" & cr
+            WebMonitorStr &= "<td style=" & ControlChars.Quote & "color:yellow" & ControlChars.Quote & ">" & Str(LicenseRemaining.Days) & "days:" & Str(LicenseRemaining.Hours) & "hrs:" & Str(LicenseRemaining.Minutes) & "min:" & Str(LicenseRemaining.Seconds) & "sec</td></tr>" & cr
         End If
-        ScreenStr &= "</table>"
+        WebMonitorStr &= "</table>"
 
         'Draw the Graph
         DrawGraph()
@@ -939,8 +939,8 @@ Partial Public Class Main
         If WebMonitorInterval <= WebExportSeconds And WebMonitor = True Then
             If PrimaryHeartbeat = True Or SecondaryHeartbeat = True Then
                 ' Strings are immutable, so the text handed to the export thread here is not
-                ' changed by later appends to ScreenStr.
-                WebMonitorOutputStr = ScreenStr
+                ' changed by later appends to WebMonitorStr.
+                WebMonitorOutputStr = WebMonitorStr
                 webmonitorExporterThread = New Thread(New ThreadStart(AddressOf WriteWebMonitor))
 
                 Try

@@ -296,8 +296,8 @@ Partial Public Class Main
             Dim tmpChildNode As XmlNode = Nothing
             For Each tmpChildNode In tmpNodeList
 
-                Dim tmpLossDeviationNode As XmlNode = tmpChildNode.SelectSingleNode("lossalertsoundthreshold")
-                If tmpLossDeviationNode Is Nothing Then
+                Dim tmpLossThresholdNode As XmlNode = tmpChildNode.SelectSingleNode("lossalertsoundthreshold")
+                If tmpLossThresholdNode Is Nothing Then
                     tmpString = ("<lossalertsoundthreshold>5</lossalertsoundthreshold>") & tmpCL & _
                             ("<lossalertsoundresetthreshold>3</lossalertsoundresetthreshold>") & tmpCL
 
@@ -534,8 +534,8 @@ At320:
                 ' that follows reads the same element and then removes it. Visual must stay ahead
                 ' of sound: swapped, the visual alert's SelectSingleNode would return Nothing and
                 ' the InnerText call would throw.
-                Dim tmptmpChildNode As XmlNode = tmpChildNode.SelectSingleNode("offlinealertsoundlimit")
-                tmpString = tmpString & ("<alertthreshold>") & tmptmpChildNode.InnerText & ("</alertthreshold>") & tmpCL
+                Dim tmpOldAlertNode As XmlNode = tmpChildNode.SelectSingleNode("offlinealertsoundlimit")
+                tmpString = tmpString & ("<alertthreshold>") & tmpOldAlertNode.InnerText & ("</alertthreshold>") & tmpCL
 
                 ' alertCounter is not reset per client, so ids are unique across the whole file.
                 ' With two clients, the first gets ids 0 to 8 and the second 9 to 17. Str puts a
@@ -548,9 +548,9 @@ At320:
                 tmpString = tmpString & ("<alert>") & tmpCL
                 tmpString = tmpString & ("<alerttype>offline</alerttype>") & tmpCL
                 tmpString = tmpString & ("<alertaction>sound</alertaction>") & tmpCL
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("offlinealertsoundlimit")
-                tmpString = tmpString & ("<alertthreshold>") & tmptmpChildNode.InnerText & ("</alertthreshold>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("offlinealertsoundlimit")
+                tmpString = tmpString & ("<alertthreshold>") & tmpOldAlertNode.InnerText & ("</alertthreshold>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
                 tmpString = tmpString & ("<alertid>") & Str(alertCounter) & ("</alertid>") & tmpCL
                 alertCounter += 1
@@ -562,9 +562,9 @@ At320:
                 tmpString = tmpString & ("<alertaction>email</alertaction>") & tmpCL
                 ' Offline alerts carry only a threshold; no reset threshold or limit is written
                 ' for them.
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("offlinealertemaillimit")
-                tmpString = tmpString & ("<alertthreshold>") & tmptmpChildNode.InnerText & ("</alertthreshold>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("offlinealertemaillimit")
+                tmpString = tmpString & ("<alertthreshold>") & tmpOldAlertNode.InnerText & ("</alertthreshold>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
                 ' alertemailname holds the server name, the same value written as emailname in the
                 ' <email> block, which ties each email alert to that entry.
@@ -583,13 +583,13 @@ At320:
                 ' reset threshold but leaves them in place for the sound alert below, which
                 ' removes them. The visual alert's limit is always written as 0, whatever
                 ' latencyalertsoundlimit holds.
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("latencyalertsoundthreshold")
-                tmpString = tmpString & ("<alertthreshold>") & tmptmpChildNode.InnerText & ("</alertthreshold>") & tmpCL
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("latencyalertsoundthreshold")
+                tmpString = tmpString & ("<alertthreshold>") & tmpOldAlertNode.InnerText & ("</alertthreshold>") & tmpCL
 
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("latencyalertsoundresetthreshold")
-                tmpString = tmpString & ("<alertresetthreshold>") & tmptmpChildNode.InnerText & ("</alertresetthreshold>") & tmpCL
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("latencyalertsoundresetthreshold")
+                tmpString = tmpString & ("<alertresetthreshold>") & tmpOldAlertNode.InnerText & ("</alertresetthreshold>") & tmpCL
 
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("latencyalertsoundlimit")
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("latencyalertsoundlimit")
                 tmpString = tmpString & ("<alertlimit>0</alertlimit>") & tmpCL
 
                 tmpString = tmpString & ("<alertid>") & Str(alertCounter) & ("</alertid>") & tmpCL
@@ -600,17 +600,17 @@ At320:
                 tmpString = tmpString & ("<alert>") & tmpCL
                 tmpString = tmpString & ("<alerttype>latency</alerttype>") & tmpCL
                 tmpString = tmpString & ("<alertaction>sound</alertaction>") & tmpCL
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("latencyalertsoundthreshold")
-                tmpString = tmpString & ("<alertthreshold>") & tmptmpChildNode.InnerText & ("</alertthreshold>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("latencyalertsoundthreshold")
+                tmpString = tmpString & ("<alertthreshold>") & tmpOldAlertNode.InnerText & ("</alertthreshold>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("latencyalertsoundresetthreshold")
-                tmpString = tmpString & ("<alertresetthreshold>") & tmptmpChildNode.InnerText & ("</alertresetthreshold>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("latencyalertsoundresetthreshold")
+                tmpString = tmpString & ("<alertresetthreshold>") & tmpOldAlertNode.InnerText & ("</alertresetthreshold>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("latencyalertsoundlimit")
-                tmpString = tmpString & ("<alertlimit>") & tmptmpChildNode.InnerText & ("</alertlimit>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("latencyalertsoundlimit")
+                tmpString = tmpString & ("<alertlimit>") & tmpOldAlertNode.InnerText & ("</alertlimit>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
                 tmpString = tmpString & ("<alertid>") & Str(alertCounter) & ("</alertid>") & tmpCL
                 alertCounter += 1
@@ -620,17 +620,17 @@ At320:
                 tmpString = tmpString & ("<alert>") & tmpCL
                 tmpString = tmpString & ("<alerttype>latency</alerttype>") & tmpCL
                 tmpString = tmpString & ("<alertaction>email</alertaction>") & tmpCL
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("latencyalertemailthreshold")
-                tmpString = tmpString & ("<alertthreshold>") & tmptmpChildNode.InnerText & ("</alertthreshold>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("latencyalertemailthreshold")
+                tmpString = tmpString & ("<alertthreshold>") & tmpOldAlertNode.InnerText & ("</alertthreshold>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("latencyalertemailresetthreshold")
-                tmpString = tmpString & ("<alertresetthreshold>") & tmptmpChildNode.InnerText & ("</alertresetthreshold>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("latencyalertemailresetthreshold")
+                tmpString = tmpString & ("<alertresetthreshold>") & tmpOldAlertNode.InnerText & ("</alertresetthreshold>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("latencyalertemaillimit")
-                tmpString = tmpString & ("<alertlimit>") & tmptmpChildNode.InnerText & ("</alertlimit>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("latencyalertemaillimit")
+                tmpString = tmpString & ("<alertlimit>") & tmpOldAlertNode.InnerText & ("</alertlimit>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
                 tmpString = tmpString & ("<alertemailname>") & tmpEmailServerName & ("</alertemailname>") & tmpCL
 
@@ -645,13 +645,13 @@ At320:
                 tmpString = tmpString & ("<alertaction>visual</alertaction>") & tmpCL
                 ' The visual packet-loss alert borrows the sound thresholds and leaves them for
                 ' the sound alert below to read and remove. Its limit is always 0.
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("lossalertsoundthreshold")
-                tmpString = tmpString & ("<alertthreshold>") & tmptmpChildNode.InnerText & ("</alertthreshold>") & tmpCL
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("lossalertsoundthreshold")
+                tmpString = tmpString & ("<alertthreshold>") & tmpOldAlertNode.InnerText & ("</alertthreshold>") & tmpCL
 
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("lossalertsoundresetthreshold")
-                tmpString = tmpString & ("<alertresetthreshold>") & tmptmpChildNode.InnerText & ("</alertresetthreshold>") & tmpCL
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("lossalertsoundresetthreshold")
+                tmpString = tmpString & ("<alertresetthreshold>") & tmpOldAlertNode.InnerText & ("</alertresetthreshold>") & tmpCL
 
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("lossalertsoundlimit")
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("lossalertsoundlimit")
                 tmpString = tmpString & ("<alertlimit>0</alertlimit>") & tmpCL
 
                 tmpString = tmpString & ("<alertid>") & Str(alertCounter) & ("</alertid>") & tmpCL
@@ -662,17 +662,17 @@ At320:
                 tmpString = tmpString & ("<alert>") & tmpCL
                 tmpString = tmpString & ("<alerttype>packetloss</alerttype>") & tmpCL
                 tmpString = tmpString & ("<alertaction>sound</alertaction>") & tmpCL
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("lossalertsoundthreshold")
-                tmpString = tmpString & ("<alertthreshold>") & tmptmpChildNode.InnerText & ("</alertthreshold>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("lossalertsoundthreshold")
+                tmpString = tmpString & ("<alertthreshold>") & tmpOldAlertNode.InnerText & ("</alertthreshold>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("lossalertsoundresetthreshold")
-                tmpString = tmpString & ("<alertresetthreshold>") & tmptmpChildNode.InnerText & ("</alertresetthreshold>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("lossalertsoundresetthreshold")
+                tmpString = tmpString & ("<alertresetthreshold>") & tmpOldAlertNode.InnerText & ("</alertresetthreshold>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("lossalertsoundlimit")
-                tmpString = tmpString & ("<alertlimit>") & tmptmpChildNode.InnerText & ("</alertlimit>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("lossalertsoundlimit")
+                tmpString = tmpString & ("<alertlimit>") & tmpOldAlertNode.InnerText & ("</alertlimit>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
                 tmpString = tmpString & ("<alertid>") & Str(alertCounter) & ("</alertid>") & tmpCL
                 alertCounter += 1
@@ -682,17 +682,17 @@ At320:
                 tmpString = tmpString & ("<alert>") & tmpCL
                 tmpString = tmpString & ("<alerttype>packetloss</alerttype>") & tmpCL
                 tmpString = tmpString & ("<alertaction>email</alertaction>") & tmpCL
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("lossalertemailthreshold")
-                tmpString = tmpString & ("<alertthreshold>") & tmptmpChildNode.InnerText & ("</alertthreshold>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("lossalertemailthreshold")
+                tmpString = tmpString & ("<alertthreshold>") & tmpOldAlertNode.InnerText & ("</alertthreshold>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("lossalertemailresetthreshold")
-                tmpString = tmpString & ("<alertresetthreshold>") & tmptmpChildNode.InnerText & ("</alertresetthreshold>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("lossalertemailresetthreshold")
+                tmpString = tmpString & ("<alertresetthreshold>") & tmpOldAlertNode.InnerText & ("</alertresetthreshold>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
-                tmptmpChildNode = tmpChildNode.SelectSingleNode("lossalertemaillimit")
-                tmpString = tmpString & ("<alertlimit>") & tmptmpChildNode.InnerText & ("</alertlimit>") & tmpCL
-                tmptmpChildNode.ParentNode.RemoveChild(tmptmpChildNode)
+                tmpOldAlertNode = tmpChildNode.SelectSingleNode("lossalertemaillimit")
+                tmpString = tmpString & ("<alertlimit>") & tmpOldAlertNode.InnerText & ("</alertlimit>") & tmpCL
+                tmpOldAlertNode.ParentNode.RemoveChild(tmpOldAlertNode)
 
                 tmpString = tmpString & ("<alertemailname>") & tmpEmailServerName & ("</alertemailname>") & tmpCL
 
@@ -719,11 +719,11 @@ At400:
             Dim deviationMode As Boolean = False
             Dim minimizeToTray As Boolean = False
             Dim balloonAlerts As Boolean = False
-            Dim refreshWebPage As Boolean = False
+            Dim webGraphHeight As Boolean = False
             Dim webGraph As Boolean = False
             Dim defaultGraph As Boolean = False
 
-            Dim startMininized As Boolean = False
+            Dim startMinimized As Boolean = False
             Dim startWithWindows As Boolean = False
             Dim startAsService As Boolean = False
 
@@ -758,7 +758,7 @@ At400:
             Dim webTableReplyPackets As Boolean = False
             Dim webTableLostPackets As Boolean = False
 
-            Dim tmpNode1Value As String = ""
+            Dim tmpColorName As String = ""
 
             ' Each flag records whether its option element already exists anywhere in the file.
             ' Only missing ones get defaults below, so existing values are never overwritten and
@@ -774,9 +774,8 @@ At400:
                         Case "balloonalerts"
                             balloonAlerts = True
                         Case "webmonitorgraphheight"
-                            ' The flag named refreshWebPage tracks webmonitorgraphheight; when
-                            ' that element is missing, a height of 100 is added.
-                            refreshWebPage = True
+                            ' When webmonitorgraphheight is missing, a height of 100 is added.
+                            webGraphHeight = True
                         Case "webmonitorgraph"
                             webGraph = True
 
@@ -784,7 +783,7 @@ At400:
                             defaultGraph = True
 
                         Case "startminimized"
-                            startMininized = True
+                            startMinimized = True
                         Case "startwithwindows"
                             startWithWindows = True
                         Case "startasservice"
@@ -822,17 +821,17 @@ At400:
                         ' their colorname text instead of by element name.
                         Case "colorname"
                             'get color name
-                            tmpNode1Value = tmpXMLReader.ReadString() 'reads the element value and moves cursor to the next element
+                            tmpColorName = tmpXMLReader.ReadString() 'reads the element value and moves cursor to the next element
 
-                            If tmpNode1Value = "graphline" Then
+                            If tmpColorName = "graphline" Then
                                 graphMachineLine = True
                             End If
 
-                            If tmpNode1Value = "graphmachineaverageline" Then
+                            If tmpColorName = "graphmachineaverageline" Then
                                 graphMachineAvgLine = True
                             End If
 
-                            If tmpNode1Value = "graphdeviationaverageline" Then
+                            If tmpColorName = "graphdeviationaverageline" Then
                                 graphDeviationAvgLine = True
                             End If
 
@@ -877,7 +876,7 @@ At400:
             End If
 
 
-            If refreshWebPage = False Then
+            If webGraphHeight = False Then
                 tmpString = tmpString & "<webmonitorgraphheight>100</webmonitorgraphheight>" & tmpCL
 
             End If
@@ -892,7 +891,7 @@ At400:
                 tmpString = tmpString & "<defaultgraph>Primary Heartbeat</defaultgraph>" & tmpCL
             End If
 
-            If startMininized = False Then
+            If startMinimized = False Then
                 tmpString = tmpString & "<startminimized>false</startminimized>" & tmpCL
             End If
 

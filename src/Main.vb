@@ -17,7 +17,7 @@ Partial Public Class Main
     Private components As System.ComponentModel.IContainer
 
     Friend WithEvents PingTimer As System.Windows.Forms.Timer
-    Friend WithEvents BtnSize As System.Windows.Forms.Button
+    Friend WithEvents ButtonOptions As System.Windows.Forms.Button
     Friend WithEvents DG As System.Windows.Forms.DataGridView
     Friend WithEvents ButtonAdd As System.Windows.Forms.Button
     Friend WithEvents ButtonRemove As System.Windows.Forms.Button
@@ -167,7 +167,7 @@ Partial Public Class Main
     Public WebMonitorFileName As String = ""
     Public WebMonitorInternalFilePath As String = ""
     Public WebMonitorOutputStr As String = ""
-    Public bmp2 As Bitmap
+    Public GraphPanelBMP As Bitmap
     Public WebMonitorBMP As Bitmap
     Public MinimizeToTray As Boolean
     Public BalloonAlerts As Boolean
@@ -244,7 +244,7 @@ Partial Public Class Main
         Dim DataGridViewCellStyle3 As System.Windows.Forms.DataGridViewCellStyle = New System.Windows.Forms.DataGridViewCellStyle
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Main))
         Me.PingTimer = New System.Windows.Forms.Timer(Me.components)
-        Me.BtnSize = New System.Windows.Forms.Button
+        Me.ButtonOptions = New System.Windows.Forms.Button
         Me.DG = New System.Windows.Forms.DataGridView
         Me.ButtonAdd = New System.Windows.Forms.Button
         Me.ButtonRemove = New System.Windows.Forms.Button
@@ -254,15 +254,15 @@ Partial Public Class Main
         CType(Me.DG, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
-        'BtnSize
+        'ButtonOptions
         '
-        Me.BtnSize.BackColor = System.Drawing.SystemColors.ButtonFace
-        Me.BtnSize.Location = New System.Drawing.Point(2, 274)
-        Me.BtnSize.Name = "BtnSize"
-        Me.BtnSize.Size = New System.Drawing.Size(115, 20)
-        Me.BtnSize.TabIndex = 2
-        Me.BtnSize.Text = "Options"
-        Me.BtnSize.UseVisualStyleBackColor = False
+        Me.ButtonOptions.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.ButtonOptions.Location = New System.Drawing.Point(2, 274)
+        Me.ButtonOptions.Name = "ButtonOptions"
+        Me.ButtonOptions.Size = New System.Drawing.Size(115, 20)
+        Me.ButtonOptions.TabIndex = 2
+        Me.ButtonOptions.Text = "Options"
+        Me.ButtonOptions.UseVisualStyleBackColor = False
         '
         'DG
         '
@@ -356,7 +356,7 @@ Partial Public Class Main
         Me.Controls.Add(Me.ButtonRemove)
         Me.Controls.Add(Me.ButtonAdd)
         Me.Controls.Add(Me.DG)
-        Me.Controls.Add(Me.BtnSize)
+        Me.Controls.Add(Me.ButtonOptions)
         Me.Font = New System.Drawing.Font("Segoe UI", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Name = "Main"

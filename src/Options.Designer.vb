@@ -26,7 +26,7 @@ Partial Class Options
         Me.Label4 = New System.Windows.Forms.Label()
         Me.Label5 = New System.Windows.Forms.Label()
         Me.EmailFrom = New System.Windows.Forms.TextBox()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.ButtonSendTestEmail = New System.Windows.Forms.Button()
         Me.Label11 = New System.Windows.Forms.Label()
         Me.CheckMax = New System.Windows.Forms.CheckBox()
         Me.Label12 = New System.Windows.Forms.Label()
@@ -62,8 +62,8 @@ Partial Class Options
         Me.CheckLatencyAlertOKSound = New System.Windows.Forms.CheckBox()
         Me.CheckLatencyAlertOKEmail = New System.Windows.Forms.CheckBox()
         Me.ViewLog = New System.Windows.Forms.Button()
-        Me.Button3 = New System.Windows.Forms.Button()
-        Me.Button4 = New System.Windows.Forms.Button()
+        Me.ButtonExportSettings = New System.Windows.Forms.Button()
+        Me.ButtonImportSettings = New System.Windows.Forms.Button()
         Me.ExportSettingsDialog = New System.Windows.Forms.SaveFileDialog()
         Me.ImportSettingsDialog = New System.Windows.Forms.OpenFileDialog()
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
@@ -197,7 +197,7 @@ Partial Class Options
         Me.TextWebMonitorPageInterval = New System.Windows.Forms.TextBox()
         Me.Label42 = New System.Windows.Forms.Label()
         Me.CheckWebMonitor = New System.Windows.Forms.CheckBox()
-        Me.CheckEnableWebMonitor = New System.Windows.Forms.Label()
+        Me.LabelEnableWebMonitor = New System.Windows.Forms.Label()
         Me.TabUpdates = New System.Windows.Forms.TabPage()
         Me.CheckUpdatesAuto = New System.Windows.Forms.CheckBox()
         Me.Label80 = New System.Windows.Forms.Label()
@@ -420,15 +420,15 @@ Partial Class Options
         Me.EmailFrom.Size = New System.Drawing.Size(167, 13)
         Me.EmailFrom.TabIndex = 22
         '
-        'Button1
+        'ButtonSendTestEmail
         '
-        Me.Button1.BackColor = System.Drawing.SystemColors.ButtonFace
-        Me.Button1.Location = New System.Drawing.Point(306, 236)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(150, 21)
-        Me.Button1.TabIndex = 21
-        Me.Button1.Text = "Send Test Email"
-        Me.Button1.UseVisualStyleBackColor = False
+        Me.ButtonSendTestEmail.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.ButtonSendTestEmail.Location = New System.Drawing.Point(306, 236)
+        Me.ButtonSendTestEmail.Name = "ButtonSendTestEmail"
+        Me.ButtonSendTestEmail.Size = New System.Drawing.Size(150, 21)
+        Me.ButtonSendTestEmail.TabIndex = 21
+        Me.ButtonSendTestEmail.Text = "Send Test Email"
+        Me.ButtonSendTestEmail.UseVisualStyleBackColor = False
         '
         'Label11
         '
@@ -791,25 +791,25 @@ Partial Class Options
         Me.ViewLog.Text = "View Alert Log..."
         Me.ViewLog.UseVisualStyleBackColor = False
         '
-        'Button3
+        'ButtonExportSettings
         '
-        Me.Button3.BackColor = System.Drawing.SystemColors.ButtonFace
-        Me.Button3.Location = New System.Drawing.Point(147, 307)
-        Me.Button3.Name = "Button3"
-        Me.Button3.Size = New System.Drawing.Size(150, 21)
-        Me.Button3.TabIndex = 59
-        Me.Button3.Text = "Export Settings to XML"
-        Me.Button3.UseVisualStyleBackColor = False
+        Me.ButtonExportSettings.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.ButtonExportSettings.Location = New System.Drawing.Point(147, 307)
+        Me.ButtonExportSettings.Name = "ButtonExportSettings"
+        Me.ButtonExportSettings.Size = New System.Drawing.Size(150, 21)
+        Me.ButtonExportSettings.TabIndex = 59
+        Me.ButtonExportSettings.Text = "Export Settings to XML"
+        Me.ButtonExportSettings.UseVisualStyleBackColor = False
         '
-        'Button4
+        'ButtonImportSettings
         '
-        Me.Button4.BackColor = System.Drawing.SystemColors.ButtonFace
-        Me.Button4.Location = New System.Drawing.Point(-1, 307)
-        Me.Button4.Name = "Button4"
-        Me.Button4.Size = New System.Drawing.Size(150, 21)
-        Me.Button4.TabIndex = 60
-        Me.Button4.Text = "Import Settings from XML"
-        Me.Button4.UseVisualStyleBackColor = False
+        Me.ButtonImportSettings.BackColor = System.Drawing.SystemColors.ButtonFace
+        Me.ButtonImportSettings.Location = New System.Drawing.Point(-1, 307)
+        Me.ButtonImportSettings.Name = "ButtonImportSettings"
+        Me.ButtonImportSettings.Size = New System.Drawing.Size(150, 21)
+        Me.ButtonImportSettings.TabIndex = 60
+        Me.ButtonImportSettings.Text = "Import Settings from XML"
+        Me.ButtonImportSettings.UseVisualStyleBackColor = False
         '
         'OpenFileDialog1
         '
@@ -1494,7 +1494,7 @@ Partial Class Options
         Me.EmailServers.Controls.Add(Me.ButtonRemoveEmailAccount)
         Me.EmailServers.Controls.Add(Me.ButtonNewEmailAccount)
         Me.EmailServers.Controls.Add(Me.DGEmail)
-        Me.EmailServers.Controls.Add(Me.Button1)
+        Me.EmailServers.Controls.Add(Me.ButtonSendTestEmail)
         Me.EmailServers.Controls.Add(Me.Panel1)
         Me.EmailServers.Location = New System.Drawing.Point(4, 22)
         Me.EmailServers.Name = "EmailServers"
@@ -1872,7 +1872,7 @@ Partial Class Options
         Me.TabWebMonitor.Controls.Add(Me.TextWebMonitorPageInterval)
         Me.TabWebMonitor.Controls.Add(Me.Label42)
         Me.TabWebMonitor.Controls.Add(Me.CheckWebMonitor)
-        Me.TabWebMonitor.Controls.Add(Me.CheckEnableWebMonitor)
+        Me.TabWebMonitor.Controls.Add(Me.LabelEnableWebMonitor)
         Me.TabWebMonitor.Location = New System.Drawing.Point(4, 22)
         Me.TabWebMonitor.Name = "TabWebMonitor"
         Me.TabWebMonitor.Padding = New System.Windows.Forms.Padding(3)
@@ -2313,15 +2313,15 @@ Partial Class Options
         Me.CheckWebMonitor.TabIndex = 8
         Me.CheckWebMonitor.UseVisualStyleBackColor = True
         '
-        'CheckEnableWebMonitor
+        'LabelEnableWebMonitor
         '
-        Me.CheckEnableWebMonitor.AutoSize = True
-        Me.CheckEnableWebMonitor.ForeColor = System.Drawing.Color.Yellow
-        Me.CheckEnableWebMonitor.Location = New System.Drawing.Point(32, 72)
-        Me.CheckEnableWebMonitor.Name = "CheckEnableWebMonitor"
-        Me.CheckEnableWebMonitor.Size = New System.Drawing.Size(107, 13)
-        Me.CheckEnableWebMonitor.TabIndex = 7
-        Me.CheckEnableWebMonitor.Text = "Enable Web Monitor:"
+        Me.LabelEnableWebMonitor.AutoSize = True
+        Me.LabelEnableWebMonitor.ForeColor = System.Drawing.Color.Yellow
+        Me.LabelEnableWebMonitor.Location = New System.Drawing.Point(32, 72)
+        Me.LabelEnableWebMonitor.Name = "LabelEnableWebMonitor"
+        Me.LabelEnableWebMonitor.Size = New System.Drawing.Size(107, 13)
+        Me.LabelEnableWebMonitor.TabIndex = 7
+        Me.LabelEnableWebMonitor.Text = "Enable Web Monitor:"
         '
         'TabUpdates
         '
@@ -2665,8 +2665,8 @@ Partial Class Options
         Me.ClientSize = New System.Drawing.Size(608, 327)
         Me.Controls.Add(Me.EditAlertRowColors)
         Me.Controls.Add(Me.HTMLExportSettings)
-        Me.Controls.Add(Me.Button4)
-        Me.Controls.Add(Me.Button3)
+        Me.Controls.Add(Me.ButtonImportSettings)
+        Me.Controls.Add(Me.ButtonExportSettings)
         Me.Controls.Add(Me.ViewLog)
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Name = "Options"

@@ -98,12 +98,12 @@ Partial Public Class Options
         Me.Close()
     End Sub
 
-    Private Sub EmailTemplate_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub Options_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Refreshes the main grid so account changes made here show there.
         Main.DrawDataGrid()
     End Sub
 
-    Private Sub EmailBody_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Options_LoadTemplate(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         ' If "Offline" matches a list item, the combo selects it and SelectedIndexChanged loads
         ' that template.
@@ -310,7 +310,7 @@ Partial Public Class Options
         EmailTo.Text = ""
         EmailName.Focus()
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub ButtonSendTestEmail_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSendTestEmail.Click
         ' Sends a test message through the account shown in the form. SendMail reports a failure.
         If DGEmail.CurrentRow.Index > 0 Then
             Main.SetMailInfo(EmailName.Text)

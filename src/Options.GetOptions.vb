@@ -15,7 +15,7 @@ Partial Public Class Options
     ''' </summary>
     Private Sub GetOptions()
         Dim DefaultGraphExists As Boolean
-        Dim WebMonitorFTPUpload As String = ""
+        Dim WebMonitorUploadMethod As String = ""
 
         LoadingData = True
 
@@ -244,10 +244,10 @@ Partial Public Class Options
                         ' Only the exact values "file" and "ftp" change the combo. Anything else
                         ' leaves it as it was, and ChangeWebMonitorUploadMethod then neither shows
                         ' nor hides the FTP controls.
-                        WebMonitorFTPUpload = reader.ReadString
-                        If WebMonitorFTPUpload = "file" Then
+                        WebMonitorUploadMethod = reader.ReadString
+                        If WebMonitorUploadMethod = "file" Then
                             ComboWebMonitorUploadMethod.Text = "File"
-                        ElseIf WebMonitorFTPUpload = "ftp" Then
+                        ElseIf WebMonitorUploadMethod = "ftp" Then
                             ComboWebMonitorUploadMethod.Text = "FTP"
                         End If
                     Case "webmonitorftpserver"

@@ -2,7 +2,7 @@ Partial Class Options
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ButtonSendTestEmail As System.Windows.Forms.Button
     Friend WithEvents Label8 As System.Windows.Forms.Label
     Friend WithEvents EmailTo As System.Windows.Forms.TextBox
     Friend WithEvents Label7 As System.Windows.Forms.Label
@@ -50,8 +50,8 @@ Partial Class Options
     Friend WithEvents CheckLatencyAlertOKSound As System.Windows.Forms.CheckBox
     Friend WithEvents CheckLatencyAlertOKEmail As System.Windows.Forms.CheckBox
     Friend WithEvents ViewLog As System.Windows.Forms.Button
-    Friend WithEvents Button3 As System.Windows.Forms.Button
-    Friend WithEvents Button4 As System.Windows.Forms.Button
+    Friend WithEvents ButtonExportSettings As System.Windows.Forms.Button
+    Friend WithEvents ButtonImportSettings As System.Windows.Forms.Button
     Friend WithEvents ExportSettingsDialog As System.Windows.Forms.SaveFileDialog
     Friend WithEvents ImportSettingsDialog As System.Windows.Forms.OpenFileDialog
     Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog

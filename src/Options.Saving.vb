@@ -42,7 +42,7 @@ Partial Public Class Options
         ' SaveTemplate should show empty rather than keep the previous template's text.
         TxtEmailSubject.Text = ""
         TxtEmailBody.Text = ""
-        Dim xincry As String = ""
+        Dim StoredText As String = ""
         Using reader1 As XmlReader = XmlReader.Create(Main.machinesXMLPath)
             Do While reader1.Read()
                 Select Case reader1.Name
@@ -50,41 +50,41 @@ Partial Public Class Options
                         ' ReadString consumes every template element, but Decrypt runs only for
                         ' the one matching Template.Text, because the condition is tested before
                         ' the assignment.
-                        xincry = reader1.ReadString()
-                        If Template.Text = "Offline" Then TxtEmailSubject.Text = Main.Decrypt(xincry)
+                        StoredText = reader1.ReadString()
+                        If Template.Text = "Offline" Then TxtEmailSubject.Text = Main.Decrypt(StoredText)
                     Case "offlineemailbody"
-                        xincry = reader1.ReadString()
-                        If Template.Text = "Offline" Then TxtEmailBody.Text = ParseStringIn(Main.Decrypt(xincry))
+                        StoredText = reader1.ReadString()
+                        If Template.Text = "Offline" Then TxtEmailBody.Text = ParseStringIn(Main.Decrypt(StoredText))
                     Case "onlineemailsubject"
-                        xincry = reader1.ReadString()
-                        If Template.Text = "Online" Then TxtEmailSubject.Text = Main.Decrypt(xincry)
+                        StoredText = reader1.ReadString()
+                        If Template.Text = "Online" Then TxtEmailSubject.Text = Main.Decrypt(StoredText)
                     Case "onlineemailbody"
-                        xincry = reader1.ReadString()
-                        If Template.Text = "Online" Then TxtEmailBody.Text = ParseStringIn(Main.Decrypt(xincry))
+                        StoredText = reader1.ReadString()
+                        If Template.Text = "Online" Then TxtEmailBody.Text = ParseStringIn(Main.Decrypt(StoredText))
                     Case "latencyemailsubject"
-                        xincry = reader1.ReadString()
-                        If Template.Text = "Latency Over Threshold" Then TxtEmailSubject.Text = Main.Decrypt(xincry)
+                        StoredText = reader1.ReadString()
+                        If Template.Text = "Latency Over Threshold" Then TxtEmailSubject.Text = Main.Decrypt(StoredText)
                     Case "latencyemailbody"
-                        xincry = reader1.ReadString()
-                        If Template.Text = "Latency Over Threshold" Then TxtEmailBody.Text = ParseStringIn(Main.Decrypt(xincry))
+                        StoredText = reader1.ReadString()
+                        If Template.Text = "Latency Over Threshold" Then TxtEmailBody.Text = ParseStringIn(Main.Decrypt(StoredText))
                     Case "latencyokemailsubject"
-                        xincry = reader1.ReadString()
-                        If Template.Text = "Latency Under Threshold" Then TxtEmailSubject.Text = Main.Decrypt(xincry)
+                        StoredText = reader1.ReadString()
+                        If Template.Text = "Latency Under Threshold" Then TxtEmailSubject.Text = Main.Decrypt(StoredText)
                     Case "latencyokemailbody"
-                        xincry = reader1.ReadString()
-                        If Template.Text = "Latency Under Threshold" Then TxtEmailBody.Text = ParseStringIn(Main.Decrypt(xincry))
+                        StoredText = reader1.ReadString()
+                        If Template.Text = "Latency Under Threshold" Then TxtEmailBody.Text = ParseStringIn(Main.Decrypt(StoredText))
                     Case "lossemailsubject"
-                        xincry = reader1.ReadString()
-                        If Template.Text = "Loss Over Threshold" Then TxtEmailSubject.Text = Main.Decrypt(xincry)
+                        StoredText = reader1.ReadString()
+                        If Template.Text = "Loss Over Threshold" Then TxtEmailSubject.Text = Main.Decrypt(StoredText)
                     Case "lossemailbody"
-                        xincry = reader1.ReadString()
-                        If Template.Text = "Loss Over Threshold" Then TxtEmailBody.Text = ParseStringIn(Main.Decrypt(xincry))
+                        StoredText = reader1.ReadString()
+                        If Template.Text = "Loss Over Threshold" Then TxtEmailBody.Text = ParseStringIn(Main.Decrypt(StoredText))
                     Case "lossokemailsubject"
-                        xincry = reader1.ReadString()
-                        If Template.Text = "Loss Under Threshold" Then TxtEmailSubject.Text = Main.Decrypt(xincry)
+                        StoredText = reader1.ReadString()
+                        If Template.Text = "Loss Under Threshold" Then TxtEmailSubject.Text = Main.Decrypt(StoredText)
                     Case "lossokemailbody"
-                        xincry = reader1.ReadString()
-                        If Template.Text = "Loss Under Threshold" Then TxtEmailBody.Text = ParseStringIn(Main.Decrypt(xincry))
+                        StoredText = reader1.ReadString()
+                        If Template.Text = "Loss Under Threshold" Then TxtEmailBody.Text = ParseStringIn(Main.Decrypt(StoredText))
                 End Select
             Loop
         End Using
@@ -420,7 +420,7 @@ Partial Public Class Options
         Log.ShowDialog()
     End Sub
 
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+    Private Sub ButtonExportSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonExportSettings.Click
         ExportSettingsDialog.Title = "Choose a Filename"
         ' The settings file is copied as stored, so values kept encrypted are written out still
         ' encrypted.
@@ -434,7 +434,7 @@ Partial Public Class Options
         End If
     End Sub
 
-    Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
+    Private Sub ButtonImportSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonImportSettings.Click
 
         ImportSettingsDialog.Title = "Please Select a File"
         ImportSettingsDialog.FileName = ""
@@ -474,7 +474,7 @@ Partial Public Class Options
     Private Sub SaveTemplate()
         Dim xDoc As New XmlDocument
         Dim xElemRoot As XmlNode
-        Dim xElemRootr As XmlNode
+        Dim ClientsNode As XmlNode
         Dim templatename As String = ""
         Dim title As String = ""
         Select Case Template.Text
@@ -499,19 +499,19 @@ Partial Public Class Options
         'look for settings if not there create it
         xElemRoot = xDoc.SelectSingleNode("/clients/" + templatename + "emailsubject")
         ' /clients is the parent used for removing and appending template elements.
-        xElemRootr = xDoc.SelectSingleNode("/clients")
+        ClientsNode = xDoc.SelectSingleNode("/clients")
 
         ' An empty subject removes its element instead of storing an encrypted empty string.
         ' GetEmailTemplates then finds no element and leaves the field blank.
         If TxtEmailSubject.Text = "" Or TxtEmailSubject.Text Is Nothing Then
-            If Not xElemRoot Is Nothing Then xElemRootr.RemoveChild(xElemRoot)
+            If Not xElemRoot Is Nothing Then ClientsNode.RemoveChild(xElemRoot)
         Else
             ' New elements are appended as the last children of /clients. The surrounding markup
             ' is built from the fixed prefix, with the encrypted text placed between the tags.
             If xElemRoot Is Nothing Then
                 Dim unit As XmlDocumentFragment = xDoc.CreateDocumentFragment()
                 unit.InnerXml = "<" + templatename + "emailsubject>" & Main.Encrypt(TxtEmailSubject.Text) & "</" + templatename + "emailsubject>"
-                xElemRootr.AppendChild(unit)
+                ClientsNode.AppendChild(unit)
             Else
                 xElemRoot.InnerText = Main.Encrypt(TxtEmailSubject.Text)
             End If
@@ -523,12 +523,12 @@ Partial Public Class Options
         ' The body is encoded with ParseStringOut before encryption. GetEmailTemplates decrypts
         ' first and then applies ParseStringIn, so the two must stay inverse and in this order.
         If TxtEmailBody.Text = "" Or TxtEmailBody.Text Is vbNullString Then
-            If Not xElemRoot Is Nothing Then xElemRootr.RemoveChild(xElemRoot)
+            If Not xElemRoot Is Nothing Then ClientsNode.RemoveChild(xElemRoot)
         Else
             If xElemRoot Is Nothing Then
                 Dim unit As XmlDocumentFragment = xDoc.CreateDocumentFragment()
                 unit.InnerXml = "<" + templatename + "emailbody>" & Main.Encrypt(ParseStringOut(TxtEmailBody.Text)) & "</" + templatename + "emailbody>"
-                xElemRootr.AppendChild(unit)
+                ClientsNode.AppendChild(unit)
             Else
                 xElemRoot.InnerText = Main.Encrypt(ParseStringOut(TxtEmailBody.Text))
             End If

@@ -50,7 +50,7 @@ Partial Class Options
     Friend WithEvents Label42 As System.Windows.Forms.Label
     Friend WithEvents TextWebMonitorInterval As System.Windows.Forms.TextBox
     Friend WithEvents CheckWebMonitor As System.Windows.Forms.CheckBox
-    Friend WithEvents CheckEnableWebMonitor As System.Windows.Forms.Label
+    Friend WithEvents LabelEnableWebMonitor As System.Windows.Forms.Label
     Friend WithEvents Label43 As System.Windows.Forms.Label
     Friend WithEvents TextWebMonitorPageInterval As System.Windows.Forms.TextBox
     Friend WithEvents ButtonHTMLFilePath As System.Windows.Forms.Button

@@ -50,7 +50,7 @@ Public Class OptionsColors
 
     Private Sub SaveChanges()
         'save xml
-        Dim env As String
+        Dim ColorPath As String
 
         Dim document As System.Xml.XmlDocument = New System.Xml.XmlDocument
         ' The whole file is loaded and rewritten on every valid change, and every colour row is
@@ -58,21 +58,21 @@ Public Class OptionsColors
         document.Load(Main.machinesXMLPath)
 
         For Each cRow As DataRow In Main.ColorTable.Rows
-            env = "/clients/color[colorname='" & cRow("Name") & "']"
+            ColorPath = "/clients/color[colorname='" & cRow("Name") & "']"
 
-            Dim xNode1 As System.Xml.XmlNode = document.SelectSingleNode(("/clients/color[colorname='" & cRow("Name") & "']"))
+            Dim ColorNode As System.Xml.XmlNode = document.SelectSingleNode(ColorPath)
 
             ' Colours with no matching node in the file are skipped.
-            If Not xNode1 Is Nothing Then
-                Dim xRed As System.Xml.XmlNode = document.SelectSingleNode(env & "/colorred")
+            If Not ColorNode Is Nothing Then
+                Dim xRed As System.Xml.XmlNode = document.SelectSingleNode(ColorPath & "/colorred")
                 ' Str puts a leading space before non-negative numbers, so 200 is written as "
                 ' 200".
                 xRed.InnerText = Str(cRow("Red"))
 
-                Dim xGreen As System.Xml.XmlNode = document.SelectSingleNode(env & "/colorgreen")
+                Dim xGreen As System.Xml.XmlNode = document.SelectSingleNode(ColorPath & "/colorgreen")
                 xGreen.InnerText = Str(cRow("Green"))
 
-                Dim xBlue As System.Xml.XmlNode = document.SelectSingleNode(env & "/colorblue")
+                Dim xBlue As System.Xml.XmlNode = document.SelectSingleNode(ColorPath & "/colorblue")
                 xBlue.InnerText = Str(cRow("Blue"))
             End If
         Next

@@ -20,14 +20,14 @@ Public Class GraphTests
                  Tick(3)
                  ' The newest samples sit at the right edge: the offline host's in the offline colour.
                  Dim Red As Integer = Color.FromArgb(255, 0, 0).ToArgb()
-                 For Each Image As Bitmap In {Forms.Main.bmp2, Forms.Main.WebMonitorBMP}
+                 For Each Image As Bitmap In {Forms.Main.GraphPanelBMP, Forms.Main.WebMonitorBMP}
                      Assert.Equal({Color.Black.ToArgb(), Red}, {Middle(Image, 40), Middle(Image, Image.Width - 1)})
                  Next
-                 Assert.Equal(Forms.Main.GraphPanel.Size, Forms.Main.bmp2.Size)
+                 Assert.Equal(Forms.Main.GraphPanel.Size, Forms.Main.GraphPanelBMP.Size)
                  Assert.Equal(100, Forms.Main.WebMonitorBMP.Height)
-                 Dim Replaced As Bitmap() = {Forms.Main.bmp2, Forms.Main.WebMonitorBMP}
+                 Dim Replaced As Bitmap() = {Forms.Main.GraphPanelBMP, Forms.Main.WebMonitorBMP}
                  RowClicked(Forms.Main.DG, RowIndex("Up"))
-                 Assert.NotEqual(Red, Middle(Forms.Main.bmp2, Forms.Main.bmp2.Width - 1))
+                 Assert.NotEqual(Red, Middle(Forms.Main.GraphPanelBMP, Forms.Main.GraphPanelBMP.Width - 1))
                  ' The images a redraw replaces are released: a released one has no size.
                  Assert.All(Replaced, Sub(Image) Assert.ThrowsAny(Of ArgumentException)(Function() Image.Width))
              End Sub)

@@ -56,12 +56,12 @@ Public Class JoinTests
                  Answer("Options", Sub(Window)
                                        Dim Dialog As Global.SymeVia.Options = Window
                                        Dialog.HTMLExportSettings.SelectedTab = Dialog.EmailServers
-                                       Dialog.Button1.PerformClick()
+                                       Dialog.ButtonSendTestEmail.PerformClick()
                                        RowClicked(Dialog.DGEmail, 1)
-                                       Dialog.Button1.PerformClick()
+                                       Dialog.ButtonSendTestEmail.PerformClick()
                                        Dialog.Close()
                                    End Sub)
-                 Forms.Main.BtnSize.PerformClick()
+                 Forms.Main.ButtonOptions.PerformClick()
                  Assert.Equal("Please make a selection first.", Shown(3))
                  Assert.True(MailReceived("Subject: SymeVia Monitor Test Email"))
              End Sub)
@@ -78,7 +78,7 @@ Public Class JoinTests
                                        Dialog.ComboDefaultGraph.SelectedIndex = 1
                                        Dialog.Close()
                                    End Sub)
-                 Forms.Main.BtnSize.PerformClick()
+                 Forms.Main.ButtonOptions.PerformClick()
                  Assert.Equal("Secondary Heartbeat", Setting("defaultgraph"))
              End Sub)
     End Sub

@@ -247,7 +247,7 @@ Friend Module Program
                               Use(Dialog)
                               Dialog.Close()
                           End Sub)
-        Forms.Main.BtnSize.PerformClick()
+        Forms.Main.ButtonOptions.PerformClick()
     End Sub
 
     ''' <summary>A grid row clicked, as DataGridView raises it.</summary>

@@ -63,7 +63,7 @@ Public Class SettingsTests
         OnUI(Sub()
                  StartProgram()
                  Answer("Choose a Filename", ChooseFile(Export))
-                 InOptions(Function(Dialog) Dialog.MainOptions, Sub(Dialog) Dialog.Button3.PerformClick())
+                 InOptions(Function(Dialog) Dialog.MainOptions, Sub(Dialog) Dialog.ButtonExportSettings.PerformClick())
                  Dim Exported As New XmlDocument
                  Exported.Load(Export)
                  Assert.Equal(SavedSettings().OuterXml, Exported.OuterXml)
@@ -78,7 +78,7 @@ Public Class SettingsTests
         OnUI(Sub()
                  StartProgram()
                  Answer("Please Select a File", ChooseFile(OldFile))
-                 InOptions(Function(Dialog) Dialog.MainOptions, Sub(Dialog) Dialog.Button4.PerformClick())
+                 InOptions(Function(Dialog) Dialog.MainOptions, Sub(Dialog) Dialog.ButtonImportSettings.PerformClick())
                  Assert.Contains("Version " & Version & " XML settings detected. Updating settings to 4.8.0", Shown)
                  AssertUpgraded()
                  Assert.Equal({"Name", "Primary Heartbeat", "Secondary Heartbeat", "Imported"}, Forms.Main.PingTable.Rows.Cast(Of DataRow).Select(Function(Machine) Machine("Name")))
