@@ -102,7 +102,7 @@ Public Class Add
 
     Private Sub Threshold_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextThreshold.KeyPress, TextResetThreshold.KeyPress, TextLimit.KeyPress
         ' Digits and backspace only, as in the Options dialog's number boxes.
-        If Asc(e.KeyChar) = 8 Then Exit Sub
+        If e.KeyChar = ControlChars.Back Then Exit Sub
         If Asc(e.KeyChar) < 48 Or Asc(e.KeyChar) > 57 Then e.Handled = True Else e.Handled = False
     End Sub
 

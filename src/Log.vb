@@ -138,16 +138,15 @@ Public Class Log
     Private Sub Log_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         ' Move all the buttons and datagrid around
         DG.Height = Me.ClientSize.Height - Me.ControlHeight
-        LogFilters.Location = New Point(LogFilters.Location.X, Me.ClientSize.Height - 20)
-        LogClose.Location = New Point(LogClose.Location.X, Me.ClientSize.Height - 20)
-        LogClear.Location = New Point(LogClear.Location.X, Me.ClientSize.Height - 20)
-        ButtonExport.Location = New Point(ButtonExport.Location.X, Me.ClientSize.Height - 20)
+        LogFilters.Location = New Point(LogFilters.Location.X, Me.ClientSize.Height - Me.ControlHeight)
+        LogClose.Location = New Point(LogClose.Location.X, Me.ClientSize.Height - Me.ControlHeight)
+        LogClear.Location = New Point(LogClear.Location.X, Me.ClientSize.Height - Me.ControlHeight)
+        ButtonExport.Location = New Point(ButtonExport.Location.X, Me.ClientSize.Height - Me.ControlHeight)
         ' As wide as the buttons, which Mono scales up with its wider font: 630 on .NET.
         Dim Width = LogClose.Right + 32
         ' This local hides the field. It holds the title bar and border height, so the form can
         ' never be taller than the screen.
         Dim ControlHeight As Integer = Me.Height - Me.ClientSize.Height
-        Dim ScreenWidth As Integer = Screen.PrimaryScreen.Bounds.Width
         Dim ScreenHeight As Integer = Screen.PrimaryScreen.Bounds.Height
         ' 15 is the row height set in DrawDataGrid. When the rows overflow, the extra 20 pixels of
         ' width leave room for the vertical scrollbar: 20 rows need 342.

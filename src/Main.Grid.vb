@@ -100,7 +100,6 @@ Partial Public Class Main
         TempLog.Load(AppDomain.CurrentDomain.BaseDirectory & "log.xml")
 
         NewLineChar = Environment.NewLine
-        NewXMLLog = ""
         ' Values are escaped, so a "<" or "&" in a name, address or event stays text.
         NewXMLLog = NewLineChar & "<logentry>" & NewLineChar & "<datetime>" & AddDateTime & "</datetime>" & NewLineChar & "<name>" & System.Security.SecurityElement.Escape(AddMachineName) & "</name>" & NewLineChar
         NewXMLLog = NewXMLLog & "<address>" & System.Security.SecurityElement.Escape(AddMachineAddress) & "</address>" & NewLineChar & "<event>" & System.Security.SecurityElement.Escape(AddEvent) & "</event>" & NewLineChar & "</logentry>" & NewLineChar
@@ -217,7 +216,6 @@ Partial Public Class Main
     End Sub
 
     Private Sub DGChangeCell()
-        Dim TitleBarHeight As Integer = Me.Height - ClientSize.Height
         ' Grows the form only when the client area exactly fits the grid (15 px per row + 1 +
         ' button), meaning no graph space yet. For example, with 4 rows and a 23 px button, 84
         ' matches and the height becomes 214.

@@ -11,8 +11,6 @@ Partial Public Class Main
     ''' the ping interval. Settings absent from the file mostly keep their previous values.
     ''' </summary>
     Public Sub DrawDataGrid()
-        Dim FormWidthDiff As Integer
-        Dim defaultGraphstr As String
         Dim WebMonitorFilePath As String
         Dim WebMonitorFTPFilePath As String
         Dim WebMonitorUploadMethod As String
@@ -20,7 +18,6 @@ Partial Public Class Main
         Dim xmlReader As XmlReader
         Dim i As Integer
 
-        FormWidthDiff = Me.Width - ClientSize.Width
         ' The base width of 201 covers columns 0 and 3 (weights 120 and 80) plus one. Each visible
         ' optional column adds its weight below, and these increments must match the weights in
         ' ScaleWindow. It is reset on every call so that reloading settings doesn't keep adding.
@@ -57,7 +54,6 @@ Partial Public Class Main
         WebMonitorFilePath = ""
         WebMonitorFTPFilePath = ""
         WebMonitorUploadMethod = ""
-        defaultGraphstr = ""
 
         ' Web columns default to shown. Below, only an exact "false" hides one, so a missing
         ' element or any other value keeps the column and adds its width. This is the reverse of
@@ -509,11 +505,8 @@ Partial Public Class Main
     ''' the graph below it, and the buttons along the bottom.
     ''' </summary>
     Private Sub ScaleWindow()
-        Dim TitleBarHeight As Integer
         Dim FormWidthDiff As Integer
         Dim newWidth As Short
-        Dim AbsoluteWidth As Integer
-        Dim AbsoluteHeight As Integer
         Dim defaultWidth As Short
         Dim j As Integer
 
@@ -521,12 +514,8 @@ Partial Public Class Main
         ' and the buttons.
         If Not (Me.WindowState = FormWindowState.Minimized) Then
 
-            TitleBarHeight = Me.Height - ClientSize.Height
             FormWidthDiff = Me.Width - ClientSize.Width
             DG.Width = ClientSize.Width
-
-            AbsoluteWidth = Screen.PrimaryScreen.Bounds.Width
-            AbsoluteHeight = Screen.PrimaryScreen.Bounds.Height
 
             defaultWidth = DG.Width
             ' The client width can never drop below MinWindowWidth, so no column is drawn narrower

@@ -226,21 +226,17 @@ Partial Public Class Main
 
     Public Function GetIPfromHostname(ByVal input As String) As String
         Try
-            Dim result As String = ""
             ' Resolution is synchronous, so each host adds its lookup time to startup.
             Dim myDNSHostEntry As System.Net.IPHostEntry = Dns.GetHostByName(input)
             ' Only the first resolved address is shown. Any lookup failure shows "Unknown" rather
             ' than stopping the load.
-            result = myDNSHostEntry.AddressList(0).ToString()
-            Return result
+            Return myDNSHostEntry.AddressList(0).ToString()
         Catch
             Return "Unknown"
         End Try
     End Function
 
     Private Sub InstallService()
-        Dim lpm_servicemsg As String = ""
-        Dim lf As String = Environment.NewLine
         Try 'use installutil, the net framework installation utility tool to install service
             Dim myprocess As New Process()
             myprocess.StartInfo.FileName = Environment.GetEnvironmentVariable("SystemRoot") + "\Microsoft.NET\Framework\v2.0.50727\InstallUtil.exe"
@@ -290,8 +286,8 @@ Partial Public Class Main
             ' slot.
             selectRow = Int(Threading.Thread.CurrentThread.Name)
             oPingResponse = oPingSender.Send(MachineListAddress(selectRow))
-            ' Status 0 is IPStatus.Success; every other status is stored as 999999.
-            If oPingResponse.Status = "0" Then
+            ' Every status but Success is stored as 999999.
+            If oPingResponse.Status = IPStatus.Success Then
                 ' RoundtripTime is a Long. Capping it keeps it within Integer and never above the
                 ' no-reply value.
                 If oPingResponse.RoundtripTime > 999999 Then

@@ -363,7 +363,7 @@ Partial Public Class Main
 
                 'Update Data Grid Cell
                 PingTableRow("Sent") = Str(ReplyCount + LostCount)
-                PingTableRow("Reply") = Str(ReplyCount + LostCount - LostCount)
+                PingTableRow("Reply") = Str(ReplyCount)
                 PingTableRow("Curr") = Str(RoundTrip) & "ms"
                 PingTableRow("Avg") = Str(AvgLatency) & "ms"
                 PingTableRow("Min") = Str(MinLatency) & "ms"

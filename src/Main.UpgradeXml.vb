@@ -28,8 +28,7 @@ Partial Public Class Main
         ' full set of defaults below and then fall through all the later steps.
         Dim tmpNode As XmlNode = tmpXML.SelectSingleNode("/clients/machinesversion")
         Dim tmpCL As String = Environment.NewLine
-        Dim tmpString As String = ""
-        tmpString = tmpCL
+        Dim tmpString As String = tmpCL
 
 
         If tmpNode IsNot Nothing Then

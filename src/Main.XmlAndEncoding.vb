@@ -86,28 +86,20 @@ Partial Public Class Main
     Public Function Encrypt(ByVal PlainText As String)
 
 
-        Dim Text As String = PlainText
-
         Dim TextToBytes As New System.Text.ASCIIEncoding
 
-        Dim TextByteValues() As Byte = TextToBytes.GetBytes(Text)
+        Dim TextByteValues() As Byte = TextToBytes.GetBytes(PlainText)
 
-        Dim Encryted As String = Convert.ToBase64String(TextByteValues, 0, TextByteValues.Length)
-
-        Return Encryted
+        Return Convert.ToBase64String(TextByteValues, 0, TextByteValues.Length)
 
     End Function
 
     Public Function Decrypt(ByVal CypherText As String)
 
 
-        Dim Encryptedoutput As String = CypherText
-
         Dim myutf As New System.Text.UTF8Encoding
 
-        Dim DecryptedText As String = myutf.GetString(Convert.FromBase64String(Encryptedoutput))
-
-        Return DecryptedText 'Will be the same as "PlainText
+        Return myutf.GetString(Convert.FromBase64String(CypherText))
 
     End Function
 #End Region

@@ -254,7 +254,6 @@ Partial Public Class Options
             End If
             ' save to xml file
             NewLine = System.Environment.NewLine
-            tText = ""
             ' Values are escaped so <, & and quotes cannot break the fragment parsed below.
             tText = NewLine + "<email>" + NewLine + "<emailname>" + SecurityElement.Escape(EmailName.Text) + "</emailname>" + NewLine
             tText = tText + "<emailfrom>" + SecurityElement.Escape(EmailFrom.Text) + "</emailfrom>" + NewLine
@@ -401,9 +400,9 @@ Partial Public Class Options
     End Sub
 
     Private Sub TextWebMonitorInterval_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextWebMonitorInterval.KeyPress
-        ' Backspace (8) always passes, and otherwise only digits 48 to 57 are accepted. Only typed
+        ' Backspace always passes, and otherwise only digits 48 to 57 are accepted. Only typed
         ' keys are filtered, so pasted text reaches TextChanged unchecked.
-        If Asc(e.KeyChar) = 8 Then Exit Sub
+        If e.KeyChar = ControlChars.Back Then Exit Sub
         If Asc(e.KeyChar) < 48 Or Asc(e.KeyChar) > 57 Then
             e.Handled = True
         Else
@@ -426,7 +425,7 @@ Partial Public Class Options
 
     Private Sub TextWebMonitorPageInterval_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextWebMonitorPageInterval.KeyPress
         ' Same digit-only rule as the monitor interval box.
-        If Asc(e.KeyChar) = 8 Then Exit Sub
+        If e.KeyChar = ControlChars.Back Then Exit Sub
         If Asc(e.KeyChar) < 48 Or Asc(e.KeyChar) > 57 Then
             e.Handled = True
         Else
@@ -469,7 +468,7 @@ Partial Public Class Options
 
     Private Sub TextWebMonitorGraphHeight_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextWebMonitorGraphHeight.KeyPress
         ' Same digit-only rule as the monitor interval box.
-        If Asc(e.KeyChar) = 8 Then Exit Sub
+        If e.KeyChar = ControlChars.Back Then Exit Sub
         If Asc(e.KeyChar) < 48 Or Asc(e.KeyChar) > 57 Then
             e.Handled = True
         Else

@@ -190,9 +190,9 @@ Partial Public Class Options
                         ' Int on non-numeric text throws here, which stops the load and skips
                         ' every later setting and the upload method layout.
                         If Int(PingInterval.Text) < 250 Then
-                            PingIntervalBar.Value = 1
+                            PingIntervalBar.Value = PingIntervalBar.Minimum
                         ElseIf Int(PingInterval.Text) > 10000 Then
-                            PingIntervalBar.Value = 40
+                            PingIntervalBar.Value = PingIntervalBar.Maximum
                         Else
                             ' Each step of the bar stands for 250, clamped to steps 1 to 40. For
                             ' example, 1000 gives 4, and 1100 gives 4.4, which is stored as 4. For

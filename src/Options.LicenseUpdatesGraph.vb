@@ -308,7 +308,7 @@ Partial Public Class Options
     End Sub
 
     Private Sub TextFTPPort_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextFTPPort.KeyPress
-        If Asc(e.KeyChar) = 8 Then Return
+        If e.KeyChar = ControlChars.Back Then Return
         If Asc(e.KeyChar) < 48 Or Asc(e.KeyChar) > 57 Then
             e.Handled = True
         Else
@@ -344,7 +344,7 @@ Partial Public Class Options
     End Sub
 
     Private Sub TextGraphLineThickness_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextGraphLineThickness.KeyPress
-        If Asc(e.KeyChar) = 8 Then Return
+        If e.KeyChar = ControlChars.Back Then Return
         If Asc(e.KeyChar) < 48 Or Asc(e.KeyChar) > 57 Then
             e.Handled = True
         Else

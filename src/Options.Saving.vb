@@ -311,9 +311,9 @@ Partial Public Class Options
     End Sub
 
     Private Sub PingInterval_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles PingInterval.KeyPress
-        ' Key 8 (backspace) is allowed, and otherwise only the digits 0 to 9 (48 to 57) are
+        ' Backspace is allowed, and otherwise only the digits 0 to 9 (48 to 57) are
         ' accepted from the keyboard.
-        If Asc(e.KeyChar) = 8 Then Exit Sub
+        If e.KeyChar = ControlChars.Back Then Exit Sub
         If Asc(e.KeyChar) < 48 Or Asc(e.KeyChar) > 57 Then e.Handled = True Else e.Handled = False
     End Sub
 
@@ -327,7 +327,7 @@ Partial Public Class Options
         If PingIntervalBar.Focused Then
             ' Each bar step is 250 ms, so a bar value of 4 gives 1000. PingInterval is not focused
             ' here, so OptionChange is called directly.
-            PingInterval.Text = Str(Int(PingIntervalBar.Value.ToString) * 250)
+            PingInterval.Text = Str(PingIntervalBar.Value * 250)
             OptionChange()
 
         End If
@@ -339,7 +339,7 @@ Partial Public Class Options
     End Sub
 
     Private Sub emailPort_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles emailPort.KeyPress
-        If Asc(e.KeyChar) = 8 Then Exit Sub
+        If e.KeyChar = ControlChars.Back Then Exit Sub
         If Asc(e.KeyChar) < 48 Or Asc(e.KeyChar) > 57 Then e.Handled = True Else e.Handled = False
     End Sub
 
@@ -372,7 +372,7 @@ Partial Public Class Options
     End Sub
 
     Private Sub AveragingPeriod_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles AveragingPeriod.KeyPress
-        If Asc(e.KeyChar) = 8 Then Exit Sub
+        If e.KeyChar = ControlChars.Back Then Exit Sub
         If Asc(e.KeyChar) < 48 Or Asc(e.KeyChar) > 57 Then e.Handled = True Else e.Handled = False
     End Sub
 
