@@ -3,7 +3,7 @@ Imports System.Xml
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-#Region " Device Discovery Tools "
+#Region "XML Functions"
     ''' <summary>
     ''' Empty FragmentString deletes the node at NodePath &amp; NodeToCheck, or returns "nonode" if
     ''' it is absent. Otherwise returns the existing node's text, or appends the fragment and

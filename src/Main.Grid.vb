@@ -6,18 +6,18 @@ Partial Public Class Main
     ' The following are used with the data grid
 
     Private Sub ButtonRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonRemove.Click
-        Dim RemoveReturn, Counter As Long
+        Dim RemoveIndex, Counter As Long
         Dim DomDoc As XmlDocument = New XmlDocument
         Dim NameQuery As String
 
         ' Row 0 of the grid is treated as "no selection", so the first machine in the table can
         ' never be removed here.
-        RemoveReturn = DG.CurrentRow.Index
+        RemoveIndex = DG.CurrentRow.Index
 
         ' Locate the row into the table for the selected machine
-        PingTableRow = PingTable.Rows(RemoveReturn)
+        PingTableRow = PingTable.Rows(RemoveIndex)
 
-        If RemoveReturn = 0 Then
+        If RemoveIndex = 0 Then
             MessageBox.Show("Please make a selection first.")
         ElseIf PingTableRow("Name") <> "Primary Heartbeat" And PingTableRow("Name") <> "Secondary Heartbeat" Then
             DomDoc.Load(machinesXMLPath)
@@ -46,14 +46,14 @@ Partial Public Class Main
                 End If
             Next
 
-            PingTable.Rows.RemoveAt(RemoveReturn)
+            PingTable.Rows.RemoveAt(RemoveIndex)
 
             ' Shift the machine arrays down over the removed entry
-            For Counter = RemoveReturn To UBound(MachineListAddress) - 1
+            For Counter = RemoveIndex To UBound(MachineListAddress) - 1
                 MachineListAddress(Counter) = MachineListAddress(Counter + 1)
             Next
 
-            For Counter = RemoveReturn To UBound(MachineListRoundTrip) - 1
+            For Counter = RemoveIndex To UBound(MachineListRoundTrip) - 1
                 MachineListRoundTrip(Counter) = MachineListRoundTrip(Counter + 1)
             Next
 

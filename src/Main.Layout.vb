@@ -242,7 +242,7 @@ Partial Public Class Main
                         PingInterval = CInt(xmlReader.ReadString())
                     Case "averagingperiod"
                         ' Int floors the parsed number, so "7.9" gives 7 and "-1.5" gives -2.
-                        AvgSamplesMax = CDbl(Int(xmlReader.ReadString()))
+                        AvgSamplesMax = Int(xmlReader.ReadString())
 
                     Case "offlineemailsubject"
                         ' Subjects and bodies are stored in the file in the form that Decrypt

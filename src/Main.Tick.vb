@@ -23,9 +23,9 @@ Partial Public Class Main
         Dim AvgLatency, LatencySum, ReplyCount, MinLatency, MaxLatency, LostCount, SampleCount As Integer
         Dim LossPercent As Double
         Dim WebMonitorStr, WebBackColor, WebHeaderColor, WebGridColor, WebTextColor As String
-        Dim OfflineSync() As Boolean
+        Dim HostSample() As Boolean
         Dim LatencyVisualCount, LatencyTrippedCount, LossVisualCount, LossTrippedCount, KeptSamples, RoundTrip As Integer
-        Dim OfflineVisual, OfflineFlag As Boolean
+        Dim OfflineVisual As Boolean
         Dim OfflineSpan, Uptime As TimeSpan
         Dim OfflineSeconds, AvgIndex, AvgDeleteIndex As Integer
         Dim AvgRow As DataRow
@@ -246,14 +246,14 @@ Partial Public Class Main
 
             PingTableRow = PingTable.Rows(RowIndex)
 
-            ReDim OfflineSync(AvgTable.Rows.Count)
+            ReDim HostSample(AvgTable.Rows.Count)
 
             'Manage the records of the average and maximums
             For AvgIndex = 0 To AvgTable.Rows.Count - 1
                 AvgTableRow = AvgTable.Rows(AvgIndex)
 
                 If AvgTableRow("Name") = PingTableRow("Name") Then
-                    OfflineSync(AvgIndex) = True
+                    HostSample(AvgIndex) = True
                 End If
 
             Next
@@ -270,10 +270,10 @@ Partial Public Class Main
                 ' appended, and deletes the older ones. With AvgSamplesMax 60 and PingInterval 500
                 ' the bound is 60 * 2 - 2 = 118, so 119 rows survive and the row added below makes
                 ' 120, which is 60 seconds of samples. Rows of other hosts are never touched.
-                If OfflineSync(AvgDeleteIndex) = True And KeptSamples <= AvgSamplesMax * (1000 / PingInterval) - 2 Then
+                If HostSample(AvgDeleteIndex) = True And KeptSamples <= AvgSamplesMax * (1000 / PingInterval) - 2 Then
                     KeptSamples = KeptSamples + 1
                 Else
-                    If OfflineSync(AvgDeleteIndex) = True Then
+                    If HostSample(AvgDeleteIndex) = True Then
                         AvgTableRow.Delete()
 
                     End If
@@ -381,7 +381,6 @@ Partial Public Class Main
             'Check for offline alerts
             OfflineSpan = Now() - Date.Parse(PingTableRow("OfflineSince"))
             OfflineSeconds = Int(OfflineSpan.TotalSeconds)
-            OfflineFlag = False
 
             'Reset Counter variables
             LatencyVisualCount = 0

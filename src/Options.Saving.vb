@@ -476,7 +476,6 @@ Partial Public Class Options
         Dim xElemRoot As XmlNode
         Dim ClientsNode As XmlNode
         Dim templatename As String = ""
-        Dim title As String = ""
         Select Case Template.Text
             Case "Offline"
                 templatename = "offline"

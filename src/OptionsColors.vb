@@ -12,8 +12,6 @@ Public Class OptionsColors
     End Sub
 
     Sub DrawDataGrid()
-        Dim xMargin As Integer = Me.Width - Me.ClientSize.Width
-
         Dim C As Integer
 
         ColorDataGrid.GridColor = Color.Gray
