@@ -417,7 +417,7 @@ Partial Public Class Options
         End If
     End Sub
 
-    Private Sub TextWebMonitorFilePath_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextWebMonitorPath.TextChanged
+    Private Sub TextWebMonitorPath_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextWebMonitorPath.TextChanged
         If TextWebMonitorPath.Focused = True Then
             OptionChange()
         End If

@@ -373,20 +373,20 @@ Partial Public Class Options
 
     End Sub
 
-    Private Sub CheckGraphMovingMachineAverage_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckGraphMachineMovingAverage.CheckedChanged
+    Private Sub CheckGraphMachineMovingAverage_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckGraphMachineMovingAverage.CheckedChanged
         If CheckGraphMachineMovingAverage.Focused Then
             OptionChange()
         End If
     End Sub
 
-    Private Sub CheckDeviationAverage_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckGraphDeviationAverage.CheckedChanged
+    Private Sub CheckGraphDeviationAverage_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckGraphDeviationAverage.CheckedChanged
         If CheckGraphDeviationAverage.Focused Then
             OptionChange()
         End If
 
     End Sub
 
-    Private Sub CheckMovingDeviationAverage_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckGraphDeviationMovingAverage.CheckedChanged
+    Private Sub CheckGraphDeviationMovingAverage_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckGraphDeviationMovingAverage.CheckedChanged
         If CheckGraphDeviationMovingAverage.Focused Then
             OptionChange()
         End If
